@@ -1,0 +1,30 @@
+Public Class UnboundTableCombo
+   Inherits System.Windows.Forms.ComboBox
+
+   'this does add the table items to the list, but the problem then is that the selectvalue
+   'property is always -1 until something is displayed!
+
+   Public Sub InitList(ByVal dView As DataView, ByVal DisplayMember As String)
+      ' Only the view's underlying table is read, so the view's filter and sort are not applied.
+      Call InitList(dView.Table, DisplayMember)
+   End Sub
+
+   Public Sub InitList(ByVal dTable As DataTable, ByVal DisplayMember As String)
+      Dim oRow As DataRow
+      For Each oRow In dTable.Rows
+         ' Appends one item per row. Existing items are not cleared.
+         Items.Add(oRow.Item(DisplayMember))
+      Next
+   End Sub
+
+   Sub New()
+      InitializeComponent()
+   End Sub
+
+   Protected Overrides Sub RefreshItem(ByVal index As Integer)
+   End Sub
+
+   Protected Overrides Sub SetItemsCore(ByVal items As System.Collections.IList)
+   End Sub
+
+End Class
