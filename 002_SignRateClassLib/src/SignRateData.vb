@@ -51,7 +51,7 @@ Public Class SignRateData
     End Enum
 
     Public Shared Function GetCurrentRoadname(ByVal roadNumber As Integer, ByVal milepost As Single) As String
-
+        Return GetRoadnameSlow(roadNumber, milepost)
     End Function
 
     Public Shared ReadOnly Property SignRateSQLConnection() As SqlCeConnection
@@ -314,7 +314,8 @@ Public Class SignRateData
 
 
     Public Shared Function GetRoadnameSlow(ByVal roadNumber As Integer, ByVal milepost As Single) As String
-
+        GetSingleRoad(roadNumber)
+        Return GetRoadname(roadNumber, milepost)
     End Function
 
     ''' <summary>
@@ -458,7 +459,8 @@ Public Class SignRateData
     End Function
 
     Public Shared Function GetLocationSlow(ByVal roadNumber As Integer, ByVal milepost As Single) As String
-
+        GetRoadnameSlow(roadNumber, milepost)
+        Return GetLocation(roadNumber, milepost)
     End Function
 
 
