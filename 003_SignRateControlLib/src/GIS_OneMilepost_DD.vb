@@ -17,8 +17,8 @@ Public Class GIS_OneMilepost_DD
     Private Const FROM_MILEPOST As String = "FROM" & " milepost"
     Private Const TO_MILEPOST As String = "TO" & " milepost"
 
-    Public Event CoordinatesChanged As IGIS_OneMilepost.CoordinatesChangedEventHandler
-    Public ReadOnly Property HasErrors() As Boolean
+    Public Event CoordinatesChanged As IGIS_OneMilepost.CoordinatesChangedEventHandler Implements IGIS_OneMilepost.CoordinatesChanged
+    Public ReadOnly Property HasErrors() As Boolean Implements IGIS_OneMilepost.HasErrors
         Get
             Return _hasErrors
         End Get
@@ -79,7 +79,7 @@ Public Class GIS_OneMilepost_DD
 
     End Sub
 
-    Public Sub SetBinding(ByVal x As Decimal, ByVal y As Decimal, ByVal z As Decimal, ByVal spatialID As String)
+    Public Sub SetBinding(ByVal x As Decimal, ByVal y As Decimal, ByVal z As Decimal, ByVal spatialID As String) Implements IGIS_OneMilepost.SetBinding
 
         _x = x
         _y = y

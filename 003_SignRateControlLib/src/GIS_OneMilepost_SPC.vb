@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports SignRateControlLib.IGIS_OneMilepost
+Imports MilepostType = SignRateControlLib.IGIS_OneMilepost.MilepostType
 
 ''' <summary>
 ''' Input panel for one milepost's spatial ID and X, Y, Z. Each field is revalidated whenever any of

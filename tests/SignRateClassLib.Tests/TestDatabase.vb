@@ -1,3 +1,4 @@
+Imports SignRateClassLib
 Imports System.Data.SqlServerCe
 Imports System.IO
 
