@@ -96,12 +96,12 @@ Public MustInherit Class MaintenanceInventoryData
                             If objMACode.Item("RemoveFlag") IsNot DBNull.Value Then
                                 If CType(objMACode.Item("RemoveFlag"), Boolean) Then
                                     'A completed maintenance activity suitable for delete already exists.
-                                    If CType(objRow.Item("Status"), Integer) = MaintenanceData.StatusType.Completed Then
+                                    If CType(objRow.Item("Status"), Integer) = MaintenanceData.StatusType.History Then
                                         IsMaintenanceReadyToDelete = True
                                         Exit For
                                     End If
                                     'Check current maintenance activity number by status
-                                    If CType(objRow.Item("Status"), Integer) = MaintenanceData.StatusType.Pending Then
+                                    If CType(objRow.Item("Status"), Integer) = MaintenanceData.StatusType.Request Then
                                         ''Good chance this may be a delete maint activity. Ask user if we should move the maintenance record to history so that we can finish with the deletion of the inventory.
                                         If MessageBox.Show(String.Format("The maintenance activity number, {0}, is a suitable maintenance activity number for delete actions on this inventory." & vbCrLf & _
                                                 "Would you like to move this record from maintenance requests to maintenance history?", objMACode.Item("LocalActivityCode")), _

@@ -160,7 +160,7 @@ Public Class UploadData
                 ' One service call is made per chunk. A CommunicationException or TimeoutException
                 ' here ends the method with False, and no chunk of this run gets its marks
                 ' written.
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadMaintenanceInserts(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadMaintenanceInserts(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 ' An empty array marks every row of this chunk finished. If the service returns
                 ' Nothing, reading Length throws NullReferenceException. The general handler turns
@@ -364,7 +364,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadMaintenanceUpdates(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadMaintenanceUpdates(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -521,7 +521,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadMaintenanceDeletes(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadMaintenanceDeletes(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -729,7 +729,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadSignPlateInserts(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadSignPlateInserts(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -922,7 +922,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadSignPlateUpdates(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadSignPlateUpdates(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -1088,7 +1088,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadSignPlateDeletes(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadSignPlateDeletes(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -1288,7 +1288,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadSignPostInserts(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadSignPostInserts(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -1478,7 +1478,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadSignPostUpdates(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadSignPostUpdates(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -1640,7 +1640,7 @@ Public Class UploadData
                     End If
                 Next
 
-                Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadSignPostDeletes(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
+                Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadSignPostDeletes(adminID, userIDEncrypted, passwordEncrypted, uploadDT, uploadKey.ToString)
 
                 If processingErrors.Length < 1 Then
                     'No errors, everything must have gone through.  Set all rows processing flag to true.
@@ -1774,7 +1774,7 @@ Public Class UploadData
             userIDEncrypted = SignRateSettings.EncryptString128Bit(userID, "ENCRYPTION_KEY_PLACEHOLDER")
             passwordEncrypted = SignRateSettings.EncryptString128Bit(password, "ENCRYPTION_KEY_PLACEHOLDER")
 
-            Dim processingErrors() As SignRateService.ProcessingErrors = sr.UploadImportNumber(adminID, userIDEncrypted, passwordEncrypted, uploadKey.ToString)
+            Dim processingErrors() As SignRate.ProcessingErrors = sr.UploadImportNumber(adminID, userIDEncrypted, passwordEncrypted, uploadKey.ToString)
             Dim sMsg As String = ""
             For i = 0 To processingErrors.Length - 1
                 ' Only PreProcessingErrorMessage is listed, numbered from 1. An entry with an

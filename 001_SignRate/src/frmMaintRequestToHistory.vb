@@ -132,7 +132,7 @@ Public Class frmMaintRequestToHistory
         If isValid Then
             ' Rows(Position) is taken to be the edited row because SynchData set Position from
             ' that row's index in Rows.
-            _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("Status") = MaintenanceStatus.Completed
+            _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("Status") = MaintenanceData.StatusType.History
             _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).EndEdit()
             ' RowState is read after EndEdit. An Added row is marked for insert only, a Modified
             ' row for update, and an Unchanged row gets no flag.

@@ -138,11 +138,11 @@ Public Class frmSignpost
             ' A GIS_View that matches no case leaves ctl as Nothing, so the DirectCast below
             ' throws and the error is logged and rethrown.
             Select Case SignRateClassLib.SignRateData.GIS_View
-                Case SignRateClassLib.SignRateData.GISView.DD
+                Case SignRateClassLib.SignRateData.GISView.DecimalDegrees
                     ctl = New SignRateControlLib.GIS_OneMilepost_DD(SignRateControlLib.IGIS_OneMilepost.MilepostType.SignPost)
-                Case SignRateClassLib.SignRateData.GISView.DMS
+                Case SignRateClassLib.SignRateData.GISView.DegreesMinutesSeconds
                     ctl = New SignRateControlLib.GIS_OneMilepost_DMS(SignRateControlLib.IGIS_OneMilepost.MilepostType.SignPost)
-                Case SignRateClassLib.SignRateData.GISView.SPC
+                Case SignRateClassLib.SignRateData.GISView.StatePlaneCoordinates
                     ctl = New SignRateControlLib.GIS_OneMilepost_SPC(SignRateControlLib.IGIS_OneMilepost.MilepostType.SignPost)
             End Select
 

@@ -209,7 +209,7 @@ Public Class frmUpload
 
                     ' A new panel is built for each failure and replaces the field. Its Try Again
                     ' and Exit events are wired to this form's handlers.
-                    fpnlFailedDetails = New UploadFailedPanel(SignRateControlLib.UploadFailedPanel.UploadCategory.Posts)
+                    fpnlFailedDetails = New UploadFailedPanel(SignRateControlLib.UploadFailedPanel.UploadCategory.Post)
                     Me.Controls.Add(fpnlFailedDetails)
                     AddHandler fpnlFailedDetails.TryAgainClicked, AddressOf btnTryAgain_Click
                     AddHandler fpnlFailedDetails.ExitClicked, AddressOf btnClose_Click
@@ -232,7 +232,7 @@ Public Class frmUpload
 
                 If Not uploadSuccess Then
 
-                    fpnlFailedDetails = New UploadFailedPanel(SignRateControlLib.UploadFailedPanel.UploadCategory.SignPlates)
+                    fpnlFailedDetails = New UploadFailedPanel(SignRateControlLib.UploadFailedPanel.UploadCategory.Plate)
                     Me.Controls.Add(fpnlFailedDetails)
                     AddHandler fpnlFailedDetails.TryAgainClicked, AddressOf btnTryAgain_Click
                     AddHandler fpnlFailedDetails.ExitClicked, AddressOf btnClose_Click
