@@ -33,7 +33,7 @@ Public Module Program
     Public Sub CreateDatabase()
         Dim file As String = New Data.Common.DbConnectionStringBuilder() With {.ConnectionString = SignRateData.SQLConnectionString}("Data Source").ToString.Replace("\"c, Path.DirectorySeparatorChar)
         If IO.File.Exists(file) Then Exit Sub
-        Dim schema As New SqlCeCommand(IO.File.ReadAllText(Path.Combine(Application.StartupPath, "SignRate.sql")), SignRateData.SignRateSQLConnection)
+        Dim schema As New SqlCeCommand(IO.File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SignRate.sql")), SignRateData.SignRateSQLConnection)
         schema.Connection.Open()
         Try
             schema.ExecuteNonQuery()

@@ -157,7 +157,7 @@ Partial Class frmMain
         Me.tbrMain.Location = New System.Drawing.Point(0, 0)
         Me.tbrMain.Name = "tbrMain"
         Me.tbrMain.ShowToolTips = True
-        Me.tbrMain.Size = New System.Drawing.Size(984, 28)
+        Me.tbrMain.Size = New System.Drawing.Size(1100, 28)
         Me.tbrMain.TabIndex = 0
         Me.tbrMain.TextAlign = System.Windows.Forms.ToolBarTextAlign.Right
         '
@@ -177,18 +177,18 @@ Partial Class frmMain
         '
         'sbMain
         '
-        Me.sbMain.Location = New System.Drawing.Point(0, 687)
+        Me.sbMain.Location = New System.Drawing.Point(0, 818)
         Me.sbMain.Name = "sbMain"
         Me.sbMain.Panels.AddRange(New System.Windows.Forms.StatusBarPanel() {Me.sbpMessage, Me.sbpInvType, Me.sbpValidation})
         Me.sbMain.ShowPanels = True
-        Me.sbMain.Size = New System.Drawing.Size(984, 22)
+        Me.sbMain.Size = New System.Drawing.Size(1100, 22)
         Me.sbMain.TabIndex = 3
         '
         'sbpMessage
         '
         Me.sbpMessage.AutoSize = System.Windows.Forms.StatusBarPanelAutoSize.Spring
         Me.sbpMessage.Name = "sbpMessage"
-        Me.sbpMessage.Width = 567
+        Me.sbpMessage.Width = 683
         '
         'sbpInvType
         '
@@ -210,14 +210,14 @@ Partial Class frmMain
         Me.FeatureSelector.Dock = System.Windows.Forms.DockStyle.Left
         Me.FeatureSelector.Location = New System.Drawing.Point(0, 28)
         Me.FeatureSelector.Name = "FeatureSelector"
-        Me.FeatureSelector.Size = New System.Drawing.Size(300, 659)
+        Me.FeatureSelector.Size = New System.Drawing.Size(360, 790)
         Me.FeatureSelector.TabIndex = 1
         '
         'splMain
         '
-        Me.splMain.Location = New System.Drawing.Point(300, 28)
+        Me.splMain.Location = New System.Drawing.Point(360, 28)
         Me.splMain.Name = "splMain"
-        Me.splMain.Size = New System.Drawing.Size(3, 659)
+        Me.splMain.Size = New System.Drawing.Size(3, 790)
         Me.splMain.TabIndex = 2
         Me.splMain.TabStop = False
         '
@@ -225,7 +225,7 @@ Partial Class frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(984, 709)
+        Me.ClientSize = New System.Drawing.Size(1100, 840)
         Me.Controls.Add(Me.splMain)
         Me.Controls.Add(Me.FeatureSelector)
         Me.Controls.Add(Me.sbMain)
@@ -233,7 +233,6 @@ Partial Class frmMain
         Me.IsMdiContainer = True
         Me.Menu = Me.mnuMain
         Me.Name = "frmMain"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "SignRate"
         CType(Me.sbpMessage, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.sbpInvType, System.ComponentModel.ISupportInitialize).EndInit()

@@ -10,4 +10,18 @@ Public Class ConditionsCombo
         Me.AddRow(CByte(3), "Poor")
     End Sub
 
+    ''' <summary>
+    ''' A combo mirrored by index may be set before it has been connected to its rows (it waits for
+    ''' its form's BindingContext); it connects to them first.
+    ''' </summary>
+    Public Overrides Property SelectedIndex() As Integer
+        Get
+            Return MyBase.SelectedIndex
+        End Get
+        Set(ByVal value As Integer)
+            If value >= Items.Count AndAlso BindingContext IsNot Nothing Then OnBindingContextChanged(EventArgs.Empty)
+            MyBase.SelectedIndex = value
+        End Set
+    End Property
+
 End Class
