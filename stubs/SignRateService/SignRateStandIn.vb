@@ -30,7 +30,7 @@ Public Class SignRateStandIn
     ''' </summary>
     Public Sub New(ByVal databaseFile As String)
         Dim isNew As Boolean = Not File.Exists(databaseFile)
-        _connectionString = String.Format("Data Source={0};Version=3;", databaseFile)
+        _connectionString = String.Format("Data Source={0};Version=3;Enlist=false;", databaseFile)
         If isNew Then
             Using c As SqliteConnection = Open()
                 For Each script As String In {"SignRate.sql", "Server.sql", "Seed.sql"}

@@ -32,7 +32,7 @@ Public Class SqlCeConnection
         Dim file As String = CStr(builder("Data Source")).Replace("\"c, "/"c)
         Dim folder As String = Path.GetDirectoryName(file)
         If folder <> "" Then Directory.CreateDirectory(folder)
-        Inner = New SqliteConnection(String.Format("Data Source={0};Version=3;Journal Mode=Wal;", file))
+        Inner = New SqliteConnection(String.Format("Data Source={0};Version=3;Journal Mode=Wal;Enlist=false;", file))
     End Sub
 
     Public Overrides Property ConnectionString As String

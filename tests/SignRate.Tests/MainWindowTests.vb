@@ -14,7 +14,7 @@ Public Class MainWindowTests
         IO.File.Delete(file)
         Program.CreateDatabase()
         Assert.True(IO.File.Exists(file))
-        TestDatabase.Execute(IO.File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Seed.sql")))
+        TestDatabase.Execute(IO.File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TestCounty.sql")))
         Assert.True(SignRateData.ValidateConnection())
         Assert.True(SignRateData.ValidateUser())
         Dim main As New frmMain

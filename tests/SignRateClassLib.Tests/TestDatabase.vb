@@ -11,9 +11,15 @@ Public Module TestDatabase
 
     Public ReadOnly Home As String = MakeHome()
 
+    ''' <summary>
+    ''' One folder per test process: an AppDomain that a test starts finds the folder already made.
+    ''' </summary>
     Private Function MakeHome() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "signrate-tests-" & Guid.NewGuid().ToString("N"))
+        Dim folder As String = Environment.GetEnvironmentVariable("SIGNRATE_TEST_HOME")
+        If folder IsNot Nothing Then Return folder
+        folder = Path.Combine(Path.GetTempPath(), "signrate-tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
+        Environment.SetEnvironmentVariable("SIGNRATE_TEST_HOME", folder)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(folder, "config"))
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(folder, "data"))
         Return folder
