@@ -11,6 +11,16 @@ Public NotInheritable Class BindingUtility
         Dim ctlBinding As New Binding(propertyName, dataSource, dataMember)
         If format IsNot Nothing Then AddHandler ctlBinding.Format, format
         If parse IsNot Nothing Then AddHandler ctlBinding.Parse, parse
+        ' A list on a tab page not yet shown may not have been connected to its rows; setting its
+        ' source again connects it, so the bound value finds its item.
+        Dim combo As ComboBox = TryCast(ctl, ComboBox)
+        If combo IsNot Nothing AndAlso combo.DataSource IsNot Nothing AndAlso combo.Items.Count = 0 AndAlso combo.BindingContext IsNot Nothing Then
+            Dim source As Object = combo.DataSource
+            Dim display As String = combo.DisplayMember
+            Dim value As String = combo.ValueMember
+            combo.DataSource = Nothing
+            BindLookup(combo, display, value, source)
+        End If
         ctl.DataBindings.Add(ctlBinding)
         Return ctlBinding
     End Function

@@ -127,9 +127,16 @@ Public Class MyDatePicker
         ByVal sender As Object, _
         ByVal e As System.EventArgs _
         ) Handles Me.BackColorChanged
+        ' The colour given to the picker marks its date box (yellow for an invalid date, any other
+        ' colour clears the mark); the picker keeps its own background.
+        If _resetting Then Exit Sub
+        Me.txtDate.BackColor = IIf(Me.BackColor = Color.Yellow, Color.Yellow, SystemColors.Window)
+        _resetting = True
         Me.BackColor = SystemColors.Control
-        Me.txtDate.BackColor = Color.Yellow
+        _resetting = False
     End Sub
+
+    Private _resetting As Boolean = False
 
     Private Sub calendar_Deactivate( _
         ByVal sender As Object, _
