@@ -38,8 +38,9 @@ Public Class InventoryTests
         field.DataBindings(0).WriteValue()
     End Sub
 
+    ''' <summary>A click on the button, whether or not its form is the active window.</summary>
     Private Shared Sub Click(ByVal form As Control, ByVal button As String)
-        Find(Of Button)(form, button).PerformClick()
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Find(Of Button)(form, button), {EventArgs.Empty})
     End Sub
 
     <Fact>
@@ -67,7 +68,7 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
-    Public Sub ASignPlateOpensUnchangedAndShowsItsContrastRatio()
+    Public Sub ASignPlateShowsItsRatioAndSavesItsChange()
         Dim window As frmMain = Main()
         Dim postForm As frmSignpost = Post(window, 900)
         Dim plate As New frmSignplates(1, 900, "5", postForm)
@@ -78,6 +79,9 @@ Public Class InventoryTests
         Assert.False(plate.HasChanges)
         Find(Of TextBox)(plate, "txtScore2").Text = "0"
         Assert.Equal("N/A", Find(Of Label)(plate, "lblRatio").Text)
+        Enter(plate, "txtLegendDetail", "FADED")
+        Click(plate, "btnSave")
+        Assert.Equal("FADED", TestDatabase.Scalar("select LegendDetail from SignPlates where SignPlateID = 1 and UpdateLegendDetail = 1 and coalesce(UpdateSerialNumber, 0) = 0"))
         plate.Dispose()
         window.Close()
     End Sub
