@@ -18,7 +18,7 @@ Public Class InventoryTests
     ''' <summary>The sign post opened as the main window opens it from its tree node.</summary>
     Private Shared Function Post(ByVal window As frmMain, ByVal id As Integer) As frmSignpost
         window.FeatureSelector.SelectNode("SI*" & id, "5")
-        GetType(frmMain).GetMethod("FeatureSelector_FeatureLoad", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(window, {"SI*" & id})
+        LoadFeature(window, "SI*" & id)
         Return CType(window.MdiChildren.Last(), frmSignpost)
     End Function
 
@@ -89,7 +89,7 @@ Public Class InventoryTests
     <Fact>
     Public Sub AReferencePointShowsTheRoadsThatMeetThere()
         Dim window As frmMain = Main()
-        GetType(frmMain).GetMethod("FeatureSelector_FeatureLoad", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(window, {"RP*2"})
+        LoadFeature(window, "RP*2")
         Dim form As frmRefPoints = CType(window.MdiChildren.Last(), frmRefPoints)
         Dim grid As DataGrid = Find(Of DataGrid)(form, "dgRefPoint")
         Assert.Equal(2, form.BindingContext(grid.DataSource, grid.DataMember).Count)
@@ -104,7 +104,7 @@ Public Class InventoryTests
     <InlineData(2, "GIS_OneMilepost_DMS")>
     <InlineData(3, "GIS_OneMilepost_SPC")>
     Public Sub TheGISViewSettingChoosesThePostsCoordinatePanel(ByVal view As Integer, ByVal panel As String)
-        Dim settings As Object = GetType(SignRateData).Assembly.GetType("SignRateClassLib.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim settings As Object = UserSettings()
         settings.GetType().GetProperty("GISView").SetValue(settings, view)
         Dim window As frmMain = Main()
         Dim form As frmSignpost = Post(window, 900)

@@ -38,13 +38,12 @@ Public Class MainWindowTests
     <Fact>
     Public Sub FeatureKeysOpenTheirFormsAsChildrenOfTheMainWindow()
         Dim main As frmMain = Started()
-        Dim load As MethodInfo = GetType(frmMain).GetMethod("FeatureSelector_FeatureLoad", BindingFlags.NonPublic Or BindingFlags.Instance)
-        load.Invoke(main, {"SI*900"})
+        LoadFeature(main, "SI*900")
         Assert.IsType(Of frmSignpost)(main.MdiChildren.Single())
         Assert.Equal("Sign", main.sbpInvType.Text)
-        load.Invoke(main, {"RP*1"})
+        LoadFeature(main, "RP*1")
         Assert.IsType(Of frmRefPoints)(main.MdiChildren.Last())
-        load.Invoke(main, {"RL*50"})
+        LoadFeature(main, "RL*50")
         Assert.Equal(2, main.MdiChildren.Length)
         main.Close()
     End Sub
@@ -69,7 +68,7 @@ Public Class MainWindowTests
         filter.Dispose()
         SignRateData.RoadFilter = Nothing
         SignRateData.RoadSort = 0
-        Dim settings As Object = GetType(SignRateData).Assembly.GetType("SignRateClassLib.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Dim settings As Object = UserSettings()
         settings.GetType().GetMethod("Reload").Invoke(settings, Nothing)
         Assert.True(SignRateData.ValidateUser())
         Assert.Equal(applied, SignRateData.RoadFilter)
