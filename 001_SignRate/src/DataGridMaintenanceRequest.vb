@@ -271,6 +271,10 @@ Public Class DataGridMaintenanceRequest
     Private Sub DataGridMaintenanceRequest_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
         'DO NOT register the row changed event if there is nothing for it to do!
         If DataTable IsNot Nothing Then
+            ' Mono raises Enter again each time the cell editor takes focus, so the handlers are
+            ' taken off first and stay attached once.
+            RemoveHandler DataTable.RowChanged, AddressOf Me.Requests_RowChanged
+            RemoveHandler DataTable.RowDeleted, AddressOf Me.Requests_RowDeleting
             AddHandler DataTable.RowChanged, AddressOf Me.Requests_RowChanged
             AddHandler DataTable.RowDeleted, AddressOf Me.Requests_RowDeleting
         End If

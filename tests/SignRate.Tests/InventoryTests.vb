@@ -22,26 +22,10 @@ Public Class InventoryTests
         Return CType(window.MdiChildren.Last(), frmSignpost)
     End Function
 
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>The inventory form's data, as its own Save and Delete reach it.</summary>
     Private Shared Function Data(ByVal form As frmInventoryButtons) As IInventory
         Return CType(GetType(frmInventoryButtons).GetField("data", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), IInventory)
     End Function
-
-    ''' <summary>Types into a bound box and leaves it, so its binding writes the value.</summary>
-    Private Shared Sub Enter(ByVal form As Control, ByVal box As String, ByVal text As String)
-        Dim field As TextBox = Find(Of TextBox)(form, box)
-        field.Text = text
-        field.DataBindings(0).WriteValue()
-    End Sub
-
-    ''' <summary>A click on the button, whether or not its form is the active window.</summary>
-    Private Shared Sub Click(ByVal form As Control, ByVal button As String)
-        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Find(Of Button)(form, button), {EventArgs.Empty})
-    End Sub
 
     <Fact>
     Public Sub ASignPostOpensWithItsFieldsAndSavesOnlyWhatChanged()
@@ -74,6 +58,8 @@ Public Class InventoryTests
         Dim plate As New frmSignplates(1, 900, "5", postForm)
         plate.Show()
         Assert.Equal("5", Find(Of Label)(plate, "lblRatio").Text)
+        ' Type III sheeting lasts 10 years: installed 2020-05-01, it is worn out on 2030-05-01.
+        Assert.Equal(Math.Round((#5/1/2030# - Now).TotalDays / 365, 1).ToString, Find(Of Label)(plate, "lblRemainingLife").Text)
         Assert.Equal("No", Find(Of ComboBox)(plate, "yCboControlSign").Text)
         Assert.NotEqual(Color.Yellow, Find(Of TextBox)(Find(Of Control)(plate, "mdpDateInstalled"), "txtDate").BackColor)
         Assert.False(plate.HasChanges)
@@ -115,6 +101,169 @@ Public Class InventoryTests
         Click(form, "btnSave")
         Assert.Equal("S9", TestDatabase.Scalar("select SpatialID from SignPosts where SignPostID = 900 and X = -122.25 and Y = 47.5"))
         settings.GetType().GetProperty("GISView").SetValue(settings, 1)
+        window.Close()
+    End Sub
+
+    ''' <summary>The answer to the maintenance history dialog: a date, who did it, OK.</summary>
+    Private Shared Function History(ByVal day As String, ByVal by As String) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim picker As SignRateControlLib.MyDatePicker = Find(Of SignRateControlLib.MyDatePicker)(dialog, "mdpMaintDate")
+                   picker.Value = day
+                   picker.DataBindings(0).WriteValue()
+                   Enter(dialog, "txtBy", by)
+                   Click(dialog, "btnOk")
+               End Sub
+    End Function
+
+    ''' <summary>The answer to the activity code selector: the code picked, then OK or Cancel.</summary>
+    Private Shared Function Code(ByVal localCode As String, ByVal button As String) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim codes As ListBox = Find(Of ListBox)(dialog, "lstCodes")
+                   If localCode IsNot Nothing Then codes.SelectedIndex = codes.FindStringExact(localCode)
+                   Click(dialog, button)
+               End Sub
+    End Function
+
+    Private Shared Sub RaiseGridEvent(ByVal grid As Control, ByVal name As String)
+        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub ANewRequestRowIsFlaggedForInsertAndSavedUnderTheNextID()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        Dim requests As DataGridMaintenanceRequest = Find(Of DataGridMaintenanceRequest)(form, "dgMRequest")
+        ' Mono raises Enter again each time a cell editor takes focus, and Leave once.
+        Dim history As Control = Find(Of Control)(form, "dgMActivity")
+        RaiseGridEvent(history, "OnEnter")
+        RaiseGridEvent(history, "OnEnter")
+        RaiseGridEvent(history, "OnLeave")
+        RaiseGridEvent(requests, "OnEnter")
+        RaiseGridEvent(requests, "OnEnter")
+        Dim row As DataRow = requests.DataTable.NewRow()
+        row("MaintenanceRequestDate") = #12/15/2026#
+        row("MaintenanceActivityNumberID") = 3
+        row("WorkOrder") = "WO-7"
+        requests.DataTable.Rows.Add(row)
+        Click(form, "btnSave")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where MaintenanceID = 3 and SignPostID = 900 and Status = 1 and InsertFlag = 1 and WorkOrder = 'WO-7'"))
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MoveToHistoryFlagsOnlyTheChangedColumnsAndOffersTheInspectionDate()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        Find(Of TabControl)(form, "tabCtlSignpost").SelectedIndex = 1
+        Answer(History("12/14/2026", "Crew 2"), Press("Yes"))
+        PressCell(Find(Of DataGrid)(form, "dgMRequest"), 0, 0)
+        Click(form, "btnSave")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where MaintenanceID = 1 and Status = 3 and MaintenanceDate like '2026-12-14%' and MaintenanceBy = 'Crew 2' and UpdateFlag = 1 and UpdateStatus = 1 and UpdateMaintenanceDate = 1 and coalesce(UpdateWorkOrder, 0) = 0"))
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 900 and LastInspection like '2026-12-14%'"))
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CloneOnAHistoryRowCopiesTheActivityToTheTickedPlates()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        Find(Of TabControl)(form, "tabCtlSignpost").SelectedIndex = 1
+        Answer(Sub(dialog)
+                   For Each plate As DataRowView In CType(Find(Of DataGridView)(dialog, "dgvPlates").DataSource, DataView)
+                       plate("DoClone") = (plate("MountPosition").ToString = "B")
+                   Next
+                   Click(dialog, "btnClone")
+               End Sub)
+        PressCell(Find(Of DataGrid)(form, "dgMActivity"), 0, 7)
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where SignPlateID is not null"))
+        Assert.Equal(2L, TestDatabase.Scalar("select SignPlateID from Maintenance where SignPlateID is not null and Status = 3 and MaintenanceActivityNumberID = 1 and MaintenanceBy = 'Crew 4' and InsertFlag = 1"))
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAsksForTheRemovalAndSoftDeletesThePostAndItsPlates()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        Answer(Press("Yes"), Code("REM - Remove", "btnOk"), History("12/14/2026", "Crew 2"))
+        Click(form, "btnDelete")
+        Assert.False(form.Visible)
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 900 and DeleteFlag = 1 and DateRemoved like '2026-12-14%'"))
+        Assert.Equal(2L, TestDatabase.Scalar("select count(*) from SignPlates where SignPostID = 900 and DeleteFlag = 1 and DateRemoved like '2026-12-14%'"))
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where SignPostID = 900 and MaintenanceActivityNumberID = 3 and Status = 3 and InsertFlag = 1 and MaintenanceBy = 'Crew 2'"))
+        ' The tree is refreshed on the second tick of the form's timer, about two seconds on.
+        Dim tree As TreeView = Find(Of TreeView)(window, "trvFeatures")
+        Dim deadline As Date = Now.AddSeconds(10)
+        While window.FeatureSelector.findNode("SI*900", tree.Nodes) IsNot Nothing AndAlso Now < deadline
+            Application.DoEvents()
+        End While
+        Assert.Null(window.FeatureSelector.findNode("SI*900", tree.Nodes))
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteTakesTheDateOfARemovalAlreadyInHistoryWithoutAsking()
+        Dim window As frmMain = Main()
+        TestDatabase.Execute("insert into Maintenance (MaintenanceID, MaintenanceActivityNumberID, MaintenanceDate, Status, SignPostID) values (3, 3, '2026-12-01 00:00:00', 3, 900)")
+        Dim form As frmSignpost = Post(window, 900)
+        Answer(Press("Yes"))
+        Click(form, "btnDelete")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 900 and DeleteFlag = 1 and DateRemoved like '2026-12-01%'"))
+        Assert.Equal(3L, TestDatabase.Scalar("select count(*) from Maintenance"))
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CloneMakesANewPostWithItsPlatesAndAsksForAMilepost()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        Answer(Code(Nothing, "btnCancel"))
+        ' A press on the button gives it the focus first.
+        form.ActiveControl = Find(Of Button)(form, "btnClone")
+        Click(form, "btnClone")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 901 and InsertFlag = 1 and Offset = 6"))
+        Assert.Equal(2L, TestDatabase.Scalar("select count(*) from SignPlates where SignPostID = 901 and InsertFlag = 1"))
+        Assert.Equal("", Find(Of TextBox)(form, "txtMilePost").Text)
+        Assert.Equal(Color.Yellow, Find(Of TextBox)(form, "txtMilePost").BackColor)
+        Assert.True(form.UnsavedClone)
+        Answer(Press("Yes"))
+        window.Close()
+        Assert.Equal(0L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 901"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewPlateTakesItsTypesDefaultsAndIsSavedUnderTheNextID()
+        Dim window As frmMain = Main()
+        Dim postForm As frmSignpost = Post(window, 900)
+        Answer(Code(Nothing, "btnCancel"))
+        Dim plate As New frmSignplates(0, 900, "5", postForm)
+        plate.Show()
+        Find(Of ComboBox)(plate, "mcCboSignplateTypeId").SelectedIndex = 1
+        Click(plate, "btnSave")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPlates where SignPlateID = 3 and SignPostID = 900 and SignPlateTypeID = 2 and SignPlateSize = '18x12' and SignColorTypeID = 2 and SheetingMaterialTypeID = 2 and InsertFlag = 1"))
+        plate.Dispose()
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub APostAndItsPlateOpenReadOnlyWhileAnUploadKeyIsStoredAndNothingWaits()
+        Dim window As frmMain = Main()
+        TestDatabase.Execute("insert into _ApplicationProperties (AdminUnitLicenseID, UploadStarted, UploadKey) values (1001, 1, '121526 10:00:00-adams')")
+        Dim locked As String = Nothing
+        Answer(Sub(box)
+                   locked = box.Text
+                   Press("OK")(box)
+               End Sub)
+        Dim form As frmSignpost = Post(window, 900)
+        Assert.Equal("Record Locked", locked)
+        Assert.True(form.IsReadOnly)
+        Assert.False(Find(Of Button)(form, "btnSave").Enabled)
+        Answer(Press("OK"))
+        Dim plate As New frmSignplates(1, 900, "5", form)
+        Assert.True(plate.IsReadOnly)
+        plate.Dispose()
+
+        TestDatabase.Execute("update SignPosts set UpdateFlag = 1")
+        Assert.False(Post(window, 900).IsReadOnly)
         window.Close()
     End Sub
 
