@@ -56,7 +56,6 @@ Partial Class frmInventoryButtons
         'btnDelete
         '
         Me.btnDelete.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnDelete.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnDelete.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.btnDelete.ImageIndex = 5
         Me.btnDelete.ImageList = Me.ilsFormImages
@@ -69,7 +68,6 @@ Partial Class frmInventoryButtons
         'btnSave
         '
         Me.btnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnSave.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnSave.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.btnSave.ImageIndex = 6
         Me.btnSave.ImageList = Me.ilsFormImages

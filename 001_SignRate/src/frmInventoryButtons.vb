@@ -328,6 +328,9 @@ Public MustInherit Class frmInventoryButtons
         Else
             DeleteInventory()
         End If
+        ' A modal form closes with OK after the delete. Set here, not on the button, because Mono
+        ' closes the form as soon as a button's DialogResult is set, before its Click handler runs.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>
@@ -370,6 +373,8 @@ Public MustInherit Class frmInventoryButtons
             btnClone.Enabled = True
             _unsavedClone = False        'clear any saved clone flag
         End If
+        ' A modal form closes with OK after the save (as with Delete above).
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>

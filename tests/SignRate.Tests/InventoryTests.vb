@@ -52,23 +52,26 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
-    Public Sub ASignPlateShowsItsRatioAndSavesItsChange()
+    Public Sub ASignPlateOpensFromThePostsGridWithItsRatioAndSavesItsChange()
         Dim window As frmMain = Main()
         Dim postForm As frmSignpost = Post(window, 900)
-        Dim plate As New frmSignplates(1, 900, "5", postForm)
-        plate.Show()
-        Assert.Equal("5", Find(Of Label)(plate, "lblRatio").Text)
+        Dim seen As New List(Of Object)
+        Answer(Sub(plate)
+                   seen.Add(Find(Of Label)(plate, "lblRatio").Text)
+                   seen.Add(Find(Of Label)(plate, "lblRemainingLife").Text)
+                   seen.Add(Find(Of ComboBox)(plate, "yCboControlSign").Text)
+                   seen.Add(Find(Of TextBox)(Find(Of Control)(plate, "mdpDateInstalled"), "txtDate").BackColor = Color.Yellow)
+                   seen.Add(CType(plate, frmSignplates).HasChanges)
+                   Find(Of TextBox)(plate, "txtScore2").Text = "0"
+                   seen.Add(Find(Of Label)(plate, "lblRatio").Text)
+                   Enter(plate, "txtLegendDetail", "FADED")
+                   Click(plate, "btnSave")
+               End Sub)
+        PressCell(Find(Of DataGrid)(postForm, "dgSignplates"), 0, 0)
         ' Type III sheeting lasts 10 years: installed 2020-05-01, it is worn out on 2030-05-01.
-        Assert.Equal(Math.Round((#5/1/2030# - Now).TotalDays / 365, 1).ToString, Find(Of Label)(plate, "lblRemainingLife").Text)
-        Assert.Equal("No", Find(Of ComboBox)(plate, "yCboControlSign").Text)
-        Assert.NotEqual(Color.Yellow, Find(Of TextBox)(Find(Of Control)(plate, "mdpDateInstalled"), "txtDate").BackColor)
-        Assert.False(plate.HasChanges)
-        Find(Of TextBox)(plate, "txtScore2").Text = "0"
-        Assert.Equal("N/A", Find(Of Label)(plate, "lblRatio").Text)
-        Enter(plate, "txtLegendDetail", "FADED")
-        Click(plate, "btnSave")
+        Dim life As String = Math.Round((#5/1/2030# - Now).TotalDays / 365, 1).ToString
+        Assert.Equal(New Object() {"5", life, "No", False, False, "N/A"}, seen.ToArray())
         Assert.Equal("FADED", TestDatabase.Scalar("select LegendDetail from SignPlates where SignPlateID = 1 and UpdateLegendDetail = 1 and coalesce(UpdateSerialNumber, 0) = 0"))
-        plate.Dispose()
         window.Close()
     End Sub
 
