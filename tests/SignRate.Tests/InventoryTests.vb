@@ -76,6 +76,17 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub APlateDeletedFromItsDialogIsSoftDeletedWithItsRemoval()
+        Dim window As frmMain = Main()
+        Dim postForm As frmSignpost = Post(window, 900)
+        Answer(Sub(plate) Click(plate, "btnDelete"), Press("Yes"), Code("REM - Remove", "btnOk"), History("12/13/2026", "Crew 5"))
+        PressCell(Find(Of DataGrid)(postForm, "dgSignplates"), 1, 0)
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPlates where DeleteFlag = 1 and SignPlateID = 2 and DateRemoved like '2026-12-13%'"))
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where SignPlateID = 2 and MaintenanceActivityNumberID = 3 and Status = 3 and InsertFlag = 1"))
+        window.Close()
+    End Sub
+
+    <Fact>
     Public Sub AReferencePointShowsTheRoadsThatMeetThere()
         Dim window As frmMain = Main()
         LoadFeature(window, "RP*2")
@@ -216,6 +227,18 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub DeleteOffersToMoveARemovalRequestToHistoryAndTakesItsDate()
+        Dim window As frmMain = Main()
+        TestDatabase.Execute("insert into Maintenance (MaintenanceID, MaintenanceActivityNumberID, MaintenanceRequestDate, Status, SignPostID) values (3, 3, '2026-12-10 00:00:00', 1, 900)")
+        Dim form As frmSignpost = Post(window, 900)
+        Answer(Press("Yes"), Press("Yes"), History("12/12/2026", "Crew 3"))
+        Click(form, "btnDelete")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 900 and DeleteFlag = 1 and DateRemoved like '2026-12-12%'"))
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where MaintenanceID = 3 and Status = 3 and MaintenanceBy = 'Crew 3' and UpdateFlag = 1"))
+        window.Close()
+    End Sub
+
+    <Fact>
     Public Sub CloneMakesANewPostWithItsPlatesAndAsksForAMilepost()
         Dim window As frmMain = Main()
         Dim form As frmSignpost = Post(window, 900)
@@ -271,7 +294,7 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
-    Public Sub TheMilepostCalculatorAddsAheadAndSubtractsBack()
+    Public Sub TheMilepostCalculatorAddsAheadSubtractsBackAndRefusesWhatIsNotANumber()
         Dim calc As New frmMPCalc
         calc.Show()
         Find(Of TextBox)(calc, "txtMilepost").Text = "12"
@@ -287,6 +310,16 @@ Public Class InventoryTests
         Click(calc, "btnS")
         Click(calc, "Button1")
         Assert.Equal("10.750", Find(Of TextBox)(calc, "txtResult").Text)
+
+        Dim errors As New List(Of String)
+        Dim note As Action(Of Form) = Sub(box)
+                                          errors.Add(box.Text)
+                                          Press("OK")(box)
+                                      End Sub
+        Answer(note, note)
+        Find(Of TextBox)(calc, "txtDistance").Text = "-"
+        Find(Of TextBox)(calc, "txtMilepost").Text = "x"
+        Assert.Equal({"Error", "Error"}, errors)
         calc.Close()
     End Sub
 End Class

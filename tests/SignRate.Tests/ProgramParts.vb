@@ -57,9 +57,10 @@ Public Module ProgramParts
                 Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))
                 If dialog Is Nothing Then Return
                 answered.Add(dialog)
-                timer.Stop()
-                pending.Dequeue()(dialog)
-                If pending.Count > 0 Then timer.Start() Else timer.Dispose()
+                Dim reply As Action(Of Form) = pending.Dequeue()
+                If pending.Count = 0 Then timer.Dispose()
+                ' Replied to after this tick, so the timer ticks on inside the dialogs the reply opens.
+                dialog.BeginInvoke(New Action(Sub() reply(dialog)))
             End Sub
         timer.Start()
     End Sub
