@@ -339,7 +339,8 @@ Public Class DataGridMaintenanceActivity
         ' DataTable reads _maintenanceInventory, so SetDataBinding must run before the grid can
         ' take focus.
         If Not Me.DataTable Is Nothing Then
-            ' Reactivate event handlers, once: Mono raises Enter again when the cell editor takes focus
+            ' Reactivate event handlers, once: Mono raises Enter again each time the cell editor
+            ' takes focus, so they are taken off first.
             RemoveHandler Me.DataTable.RowChanged, AddressOf Activities_RowChanged
             RemoveHandler Me.DataTable.RowDeleted, AddressOf Activities_RowDeleting
             AddHandler Me.DataTable.RowChanged, AddressOf Activities_RowChanged

@@ -138,10 +138,6 @@ Public Class InventoryTests
                End Sub
     End Function
 
-    Private Shared Sub RaiseGridEvent(ByVal grid As Control, ByVal name As String)
-        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub ANewRequestRowIsFlaggedForInsertAndSavedUnderTheNextID()
         Dim window As frmMain = Main()
@@ -149,11 +145,11 @@ Public Class InventoryTests
         Dim requests As DataGridMaintenanceRequest = Find(Of DataGridMaintenanceRequest)(form, "dgMRequest")
         ' Mono raises Enter again each time a cell editor takes focus, and Leave once.
         Dim history As Control = Find(Of Control)(form, "dgMActivity")
-        RaiseGridEvent(history, "OnEnter")
-        RaiseGridEvent(history, "OnEnter")
-        RaiseGridEvent(history, "OnLeave")
-        RaiseGridEvent(requests, "OnEnter")
-        RaiseGridEvent(requests, "OnEnter")
+        Raise(history, "OnEnter", EventArgs.Empty)
+        Raise(history, "OnEnter", EventArgs.Empty)
+        Raise(history, "OnLeave", EventArgs.Empty)
+        Raise(requests, "OnEnter", EventArgs.Empty)
+        Raise(requests, "OnEnter", EventArgs.Empty)
         Dim row As DataRow = requests.DataTable.NewRow()
         row("MaintenanceRequestDate") = #12/15/2026#
         row("MaintenanceActivityNumberID") = 3

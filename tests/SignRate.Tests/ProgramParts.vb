@@ -34,14 +34,19 @@ Public Module ProgramParts
     End Sub
 
     Public Sub Click(ByVal button As Button)
-        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        Raise(button, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Raises the control's event through its protected On... method, as the control itself does.</summary>
+    Public Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
     End Sub
 
     ''' <summary>A mouse press in the middle of the grid's cell, as the user's click starts it.</summary>
     Public Sub PressCell(ByVal grid As DataGrid, ByVal row As Integer, ByVal column As Integer)
         grid.CurrentCell = New DataGridCell(row, column)
         Dim cell As Rectangle = grid.GetCellBounds(row, column)
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)})
+        Raise(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0))
     End Sub
 
     ''' <summary>
