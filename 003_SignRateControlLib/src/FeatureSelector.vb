@@ -507,6 +507,9 @@ Public Class FeatureSelector
     End Sub
 
     Public Sub HideFeatureViewList()
+        ' Mono maps a child form that has shrunk to no height again in an endless loop when it grows
+        ' or is shown; hidden first, it keeps its size, and DisplayFeatureViewList shows it again.
+        frmFeatureViewList.Hide()
         Me.Panel3.Height = 0
         Me.FeatureViewSelectorVisible = False
     End Sub

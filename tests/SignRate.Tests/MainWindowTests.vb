@@ -85,6 +85,36 @@ Public Class MainWindowTests
         main.Close()
     End Sub
 
+    <Fact>
+    Public Sub AFilterThatWasOnAtExitFiltersTheRoadListAtTheStart()
+        Dim settings As Object = UserSettings()
+        settings("Filter") = "*4***False*True"
+        settings.Save()
+        Dim main As frmMain = Started()
+        Try
+            Assert.Equal(1, Roads(main))
+            Assert.True(main.tbbFilterOn.Pushed)
+        Finally
+            main.Close()
+            settings("Filter") = ""
+            settings.Save()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheFeatureTypesPanelOpensAgainAfterItsCloseBox()
+        Dim main As frmMain = Started()
+        Dim types As CheckedListBox = CType(main.FeatureSelector.Controls.Find("clbFeatureList", True)(0), CheckedListBox)
+        types.FindForm().Close()
+        Application.DoEvents()
+        SignRateData.RemoveFeatureType("SI")
+        main.mnuFeatureTypes.PerformClick()
+        main.mnuFeatureTypes.PerformClick()
+        Assert.True(types.FindForm().Visible)
+        Assert.Equal({True, True, False}, Enumerable.Range(0, types.Items.Count).Select(Function(i) types.GetItemChecked(i)).ToArray())
+        main.Close()
+    End Sub
+
     ''' <summary>An inventory form that raises the shared events as the inventory forms do.</summary>
     Private Class Inventory
         Inherits frmSignpost
