@@ -9,6 +9,15 @@ Public Class IntelliSenseTextBox
 
     Sub New()
         InitializeComponent()
+        ' Both code tables: the download stores the state codes and the local ones in the same
+        ' columns, and a local code is as valid an entry as a state one. Level and Code are what
+        ' IntelliSenseList.SetLevel filters on; a level ends where SetLevel's typed lengths do.
+        Dim codes As String = "select BARSCode, Description, BARSCode as Code, case when len(BARSCode) <= 3 then 1 " _
+                              & "when len(BARSCode) <= 5 then 2 else 3 end as Level from "
+        intelliData = New DataTable
+        Dim da As New SqlServerCe.SqlCeDataAdapter(New SqlServerCe.SqlCeCommand(codes & "StateBARSCodes union " _
+            & codes & "LocalBARSCodes order by BARSCode", SignRateClassLib.SignRateData.SignRateSQLConnection))
+        da.Fill(intelliData)
     End Sub
 
 

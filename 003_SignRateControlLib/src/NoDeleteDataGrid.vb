@@ -10,7 +10,7 @@ Public Class NoDeleteDataGrid
             'do nothing
             Return True
         End If
-        MyBase.ProcessCmdKey(msg, keydata)
+        Return MyBase.ProcessCmdKey(msg, keydata)
 
     End Function
 End Class

@@ -124,9 +124,11 @@ Public Class ViewFilter
 
     Public Sub RemoveColumn(ByVal column As String)
         Columns.Remove(column)
+        ResetList()
     End Sub
 
     Public Sub ClearColumns()
         Columns.Clear()
+        ResetList()
     End Sub
 End Class

@@ -175,6 +175,23 @@ Public Class ControlsTests
         Box(filter, "txtFilter").Text = "oak"
         Assert.Equal(1, filter.DataView.Count)
         Assert.Equal(12, filter.DataView(0)("RoadNumber"))
+        filter.AddColumn("RoadNumber", "Number")
+        filter.RemoveColumn("Name")
+        Assert.Equal({"Number"}, CType(Box(filter, "cboFilterColumn"), ComboBox).Items.Cast(Of Object)().ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub TheNoDeleteGridSwallowsDeleteAndPassesOnWhatItsFormHandles()
+        Dim host As New Form With {.Menu = New MainMenu}
+        Dim refreshed As Boolean = False
+        host.Menu.MenuItems.Add(New MenuItem("Refresh", Sub() refreshed = True, Shortcut.F5))
+        Dim grid As New NoDeleteDataGrid
+        host.Controls.Add(grid)
+        host.Show()
+        Dim processCmdKey As MethodInfo = GetType(NoDeleteDataGrid).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Assert.True(CBool(processCmdKey.Invoke(grid, {New Message, Keys.Delete})))
+        Assert.True(CBool(processCmdKey.Invoke(grid, {New Message, Keys.F5})))
+        Assert.True(refreshed)
     End Sub
 
     <Fact>
@@ -197,5 +214,40 @@ Public Class ControlsTests
         ordering.GetType().GetMethod("scrollArrows_Scroll", BindingFlags.NonPublic Or BindingFlags.Instance) _
             .Invoke(ordering, {ordering, New ScrollEventArgs(ScrollEventType.SmallIncrement, 0)})
         Assert.Equal({1, 0}, {items.Rows(0)("SortOrder"), items.Rows(1)("SortOrder")})
+    End Sub
+End Class
+
+<Collection("Database")>
+Public Class IntelliSenseTextBoxTests
+
+    Private Shared Sub Run(ByVal box As IntelliSenseTextBox, ByVal method As String, ByVal ParamArray args() As Object)
+        GetType(IntelliSenseTextBox).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, args)
+    End Sub
+
+    <Fact>
+    Public Sub TheBoxSuggestsTheDownloadedCodesLevelByLevelAndRevertsAnUnknownCode()
+        TestDatabase.Reset(
+            "insert into StateBARSCodes (BARSCode, Description) values ('542', 'Roads and streets')",
+            "insert into StateBARSCodes (BARSCode, Description) values ('542.6', 'Traffic')",
+            "insert into StateBARSCodes (BARSCode, Description) values ('542.64', 'Traffic control devices')",
+            "insert into LocalBARSCodes (BARSCode, Description) values ('543', 'Administration')")
+        Dim host As New Form
+        Dim box As New IntelliSenseTextBox With {.TextBoxText = "543"}
+        host.Controls.Add(box)
+        host.Show()
+        Run(box, "IntelliSenseTextBox_Enter", box, EventArgs.Empty)
+        Dim text As Control = box.Controls.Find("txtResult", True)(0)
+        text.Text = "54"
+        Dim suggestions As ListBox = CType(Application.OpenForms.OfType(Of IntelliSenseList)().Single().Controls.Find("lstItems", True)(0), ListBox)
+        Assert.Equal({"542", "543"}, suggestions.Items.Cast(Of Object)().Select(Function(item) suggestions.GetItemText(item)).ToArray())
+        Assert.Equal("542", suggestions.Text)
+        Run(box, "ProcessDialogKey", Keys.OemPeriod)
+        Assert.Equal({"542.6"}, suggestions.Items.Cast(Of Object)().Select(Function(item) suggestions.GetItemText(item)).ToArray())
+        Run(box, "ProcessKeyPreview", Message.Create(text.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero))
+        Assert.Equal("542.6", text.Text)
+        text.Text = "999"
+        Run(box, "IntelliSenseTextBox_Leave", box, EventArgs.Empty)
+        Assert.Equal("543", text.Text)
+        host.Close()
     End Sub
 End Class
