@@ -239,10 +239,11 @@ Public Class IntelliSenseTextBoxTests
         Dim text As Control = box.Controls.Find("txtResult", True)(0)
         text.Text = "54"
         Dim suggestions As ListBox = CType(Application.OpenForms.OfType(Of IntelliSenseList)().Single().Controls.Find("lstItems", True)(0), ListBox)
-        Assert.Equal({"542", "543"}, suggestions.Items.Cast(Of Object)().Select(Function(item) suggestions.GetItemText(item)).ToArray())
+        Dim shown As Func(Of String()) = Function() suggestions.Items.Cast(Of Object)().Select(Function(item) suggestions.GetItemText(item)).ToArray()
+        Assert.Equal({"542", "543"}, shown())
         Assert.Equal("542", suggestions.Text)
         Run(box, "ProcessDialogKey", Keys.OemPeriod)
-        Assert.Equal({"542.6"}, suggestions.Items.Cast(Of Object)().Select(Function(item) suggestions.GetItemText(item)).ToArray())
+        Assert.Equal({"542.6"}, shown())
         Run(box, "ProcessKeyPreview", Message.Create(text.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero))
         Assert.Equal("542.6", text.Text)
         text.Text = "999"
