@@ -22,7 +22,8 @@ Public Class DataGridMaintenanceActivity
 
     Public ReadOnly Property DataTable() As DataTable
         Get
-            ' Reading this throws if SetDataBinding has not been called yet.
+            ' Nothing until SetDataBinding has been called.
+            If _maintenanceInventory Is Nothing Then Return Nothing
             Return _maintenanceInventory.DataSet.Tables("Maintenance")
         End Get
     End Property
@@ -211,13 +212,13 @@ Public Class DataGridMaintenanceActivity
         ' last.
         _hasMoreErrors = False
 
-        ' Check if a row is added or removed
+        ' Check if a row is added or removed. Only a new row left blank is dropped; a saved row
+        ' that is cleared stays and is checked below.
 
-        If row.Item("MaintenanceTime") Is DBNull.Value And row.Item("MaintenanceDate") Is DBNull.Value And row.Item("MaintenanceActivityNumberID") Is DBNull.Value And row.Item("MaintenanceActivityReasonTypeID") Is DBNull.Value And row.Item("MaintenanceBy") Is DBNull.Value Then
+        If row.RowState = DataRowState.Added And row.Item("MaintenanceTime") Is DBNull.Value And row.Item("MaintenanceDate") Is DBNull.Value And row.Item("MaintenanceActivityNumberID") Is DBNull.Value And row.Item("MaintenanceActivityReasonTypeID") Is DBNull.Value And row.Item("MaintenanceBy") Is DBNull.Value Then
             row.ClearErrors()
             row.Delete()
             row.AcceptChanges()
-            MsgBox(row.RowState.ToString)
 
             ' Reactivate event handler
             AddHandler DataTable.RowChanged, AddressOf Activities_RowChanged
@@ -336,8 +337,7 @@ Public Class DataGridMaintenanceActivity
 
     Private Sub DataGridMaintenanceActivity_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
         ' The table handlers are attached only while the grid has focus and detached on Leave.
-        ' DataTable reads _maintenanceInventory, so SetDataBinding must run before the grid can
-        ' take focus.
+        ' DataTable is Nothing until SetDataBinding has run.
         If Not Me.DataTable Is Nothing Then
             ' Reactivate event handlers, once: Mono raises Enter again each time the cell editor
             ' takes focus, so they are taken off first.

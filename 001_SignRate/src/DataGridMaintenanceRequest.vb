@@ -19,6 +19,7 @@ Public Class DataGridMaintenanceRequest
 
     Public ReadOnly Property DataTable() As DataTable
         Get
+            If _maintenanceInventory Is Nothing Then Return Nothing
             Return _maintenanceInventory.DataSet.Tables("Maintenance")
         End Get
     End Property
@@ -202,10 +203,10 @@ Public Class DataGridMaintenanceRequest
         ' Reset on every change, so the value reflects only the last row changed.
         _hasMoreErrors = False
 
-        ' A row with no date, comment or code counts as blank. Delete then AcceptChanges removes
-        ' it from the table entirely. RowDeleted is detached so the soft delete does not bring it
-        ' back.
-        If row.Item("MaintenanceRequestDate") Is DBNull.Value And row.Item("RequestComment") Is DBNull.Value And row.Item("MaintenanceActivityNumberID") Is DBNull.Value Then
+        ' A new row with no date, comment or code counts as blank. Delete then AcceptChanges
+        ' removes it from the table entirely. RowDeleted is detached so the soft delete does not
+        ' bring it back. A saved row that is cleared stays and is checked below.
+        If row.RowState = DataRowState.Added And row.Item("MaintenanceRequestDate") Is DBNull.Value And row.Item("RequestComment") Is DBNull.Value And row.Item("MaintenanceActivityNumberID") Is DBNull.Value Then
             row.ClearErrors()
             row.Delete()
             row.AcceptChanges()

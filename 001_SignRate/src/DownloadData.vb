@@ -165,7 +165,9 @@ Public Class DownloadData
 			' Workers get the already encrypted credentials and pass them on unchanged.
 			args(1) = userIDEncrypted
 			args(2) = passwordEncrypted
-			args(3) = dsMaint
+			' Each worker filters a copy of its own: building a view's index on one shared table from
+			' several threads is not safe.
+			args(3) = dsMaint.Copy()
 			args(4) = x
 			args(5) = sectionSize
 			threadWorker.Start(args)
@@ -176,7 +178,7 @@ Public Class DownloadData
 			args2(0) = adminID
 			args2(1) = userIDEncrypted
 			args2(2) = passwordEncrypted
-			args2(3) = dsMaint
+			args2(3) = dsMaint.Copy()
 			args2(4) = x
 			args2(5) = x + sectionSize
 			threadWorker2.Start(args2)
@@ -187,7 +189,7 @@ Public Class DownloadData
 			args3(0) = adminID
 			args3(1) = userIDEncrypted
 			args3(2) = passwordEncrypted
-			args3(3) = dsMaint
+			args3(3) = dsMaint.Copy()
 			args3(4) = x
 			args3(5) = x + sectionSize
 			threadWorker3.Start(args3)
@@ -198,7 +200,7 @@ Public Class DownloadData
 			args4(0) = adminID
 			args4(1) = userIDEncrypted
 			args4(2) = passwordEncrypted
-			args4(3) = dsMaint
+			args4(3) = dsMaint.Copy()
 			args4(4) = x
 			args4(5) = x + sectionSize
 			threadWorker4.Start(args4)
@@ -210,7 +212,7 @@ Public Class DownloadData
 			args5(0) = adminID
 			args5(1) = userIDEncrypted
 			args5(2) = passwordEncrypted
-			args5(3) = dsMaint
+			args5(3) = dsMaint.Copy()
 			args5(4) = x
 			args5(5) = x + sectionSize
 			threadWorker5.Start(args5)
@@ -227,7 +229,8 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			' A client faulted by a failed call can only be aborted; Close would throw over the handled error.
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 	End Function
 
@@ -259,7 +262,7 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 	End Function
 
@@ -284,7 +287,7 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 	End Function
 
@@ -318,7 +321,7 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 	End Function
 
@@ -348,7 +351,7 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 	End Function
 
@@ -420,7 +423,7 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 	End Function
 
@@ -448,7 +451,7 @@ Public Class DownloadData
 			MessageBox.Show("Timeout occurred connecting to Server")
 
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 
 		End Try
 		Return dsFilters
@@ -548,7 +551,7 @@ Public Class DownloadData
 		Catch ex As Exception
 			MessageBox.Show($"Error Message: {ex.Message}{vbCrLf}{vbCrLf}Inner Exception:{ex.InnerException}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		Finally
-			service.Close()
+			If service.State = System.ServiceModel.CommunicationState.Faulted Then service.Abort() Else service.Close()
 		End Try
 		Return result
 	End Function

@@ -154,6 +154,15 @@ Public Class MaintenanceData
                 .Add("@SignPlateID", SqlDbType.Int, 4, "SignPlateID")
             End With
             _maintenanceAdapter.InsertCommand = insCmd
+
+            With delCmd
+                ' A deleted row is kept and flagged, as the other inventory tables do.
+                .CommandText = "UPDATE Maintenance SET DeleteFlag = 1 WHERE MaintenanceID = @MaintenanceID"
+                .CommandType = CommandType.Text
+                .Connection = SignRateData.SignRateSQLConnection
+            End With
+            delCmd.Parameters.Add("@MaintenanceID", SqlDbType.BigInt, 8, "MaintenanceID")
+            _maintenanceAdapter.DeleteCommand = delCmd
         Catch ex As Exception
             Throw ex
         End Try
@@ -209,6 +218,8 @@ Public Class MaintenanceData
                 .Item(KeyName).Value = ID
             End With
             selCmdDA.SelectCommand = selCmd
+            ' A second Fill on the same DataSet loads the lookups afresh instead of appending.
+            If _dataSet.Tables.Contains("MaintenanceActivityNumberCode") Then _dataSet.Tables("MaintenanceActivityNumberCode").Clear()
             selCmdDA.Fill(_dataSet, "MaintenanceActivityNumberCode")
 
             'Fills maintenance activity reasons code table
@@ -221,6 +232,7 @@ Public Class MaintenanceData
                 ' activity parameters are cleared first.
                 .Parameters.Clear()
             End With
+            If _dataSet.Tables.Contains("MaintenanceActivityReasonCode") Then _dataSet.Tables("MaintenanceActivityReasonCode").Clear()
             selCmdDA.Fill(_dataSet, "MaintenanceActivityReasonCode")
 
             'Fills maintenance request by code table
@@ -230,12 +242,15 @@ Public Class MaintenanceData
                 .CommandText = "SELECT MaintenanceRequestByID, ISNULL(RequestByName +  ' - ' + RequestByCode,'') AS RequestBy FROM MaintenanceRequestBy mrb join RequestByType rbt on mrb.RequestByTypeID = rbt.RequestByTypeID Order By RequestByName"
                 .Parameters.Clear()
             End With
+            If _dataSet.Tables.Contains("MaintenanceRequestBy") Then _dataSet.Tables("MaintenanceRequestBy").Clear()
             selCmdDA.Fill(_dataSet, "MaintenanceRequestBy")
 
-            'Finally, set realtionsip
-            _dataSet.Relations.Add(RelationshipName, _
-                                   _dataSet.Tables(_parentInventoryType.ToString).Columns(parentKeyColumn.ColumnName), _
-                                   _dataSet.Tables("Maintenance").Columns(ParentKeyName), True)
+            'Finally, set realtionsip, once for the DataSet
+            If Not _dataSet.Relations.Contains(RelationshipName) Then
+                _dataSet.Relations.Add(RelationshipName, _
+                                       _dataSet.Tables(_parentInventoryType.ToString).Columns(parentKeyColumn.ColumnName), _
+                                       _dataSet.Tables("Maintenance").Columns(ParentKeyName), True)
+            End If
 
             ' New rows count up from the seed. Example: a seed of 500 gives 500, 501, 502.
             With _dataSet.Tables("Maintenance").Columns("MaintenanceID")
@@ -393,7 +408,7 @@ Public Class MaintenanceData
             ' stops, and the rows before it are already written and accepted.
             Dim dRows(0) As DataRow
 
-            For Each dr As DataRow In _dataSet.Tables("Maintenance").Rows
+            For Each dr As DataRow In _dataSet.Tables("Maintenance").Select("", "", DataViewRowState.CurrentRows Or DataViewRowState.Deleted)
                 If dr.RowState = DataRowState.Modified Then
                     ' The flags are set before Update, so the UPDATE statement writes them.
                     dr.BeginEdit()
@@ -412,9 +427,9 @@ Public Class MaintenanceData
                 End If
                 dRows(0) = dr
                 _maintenanceAdapter.Update(dRows)
-                ' AcceptChanges on a Deleted row would remove it from the table while this For
-                ' Each is still walking the Rows collection.
-                If dr.RowState <> DataRowState.Deleted Then
+                ' Update accepts a deleted row itself, which takes it out of the table, so the loop
+                ' walks a copy of the rows and leaves that one be.
+                If dr.RowState <> DataRowState.Detached Then
                     dr.AcceptChanges()
                 End If
             Next
@@ -462,6 +477,11 @@ Public Class MaintenanceData
                     newRow.AcceptChanges()
                 Next
             End If
+
+            'Copy edited and deleted rows with their original values, so Save still sends them
+            For Each row As DataRow In tbl.Rows
+                If row.RowState = DataRowState.Modified Or row.RowState = DataRowState.Deleted Then _dataSet.Tables("Maintenance").ImportRow(row)
+            Next
 
             'Renumber new rows
             If tbl.GetChanges(DataRowState.Added) IsNot Nothing Then

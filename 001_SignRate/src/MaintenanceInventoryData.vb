@@ -109,13 +109,14 @@ Public MustInherit Class MaintenanceInventoryData
                                                 MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                             'There's only one decision from the user - Move the maintenance record to history.
                                             Dim frmMaint As New frmMaintRequestToHistory(Me, objRow)
-                                            ' The dialog result is not read, so answering Yes is
-                                            ' enough to mark the inventory ready for delete.
-                                            frmMaint.ShowDialog()
-                                            'Save outstanding changes to database.
-                                            Me.Save()
-                                            IsMaintenanceReadyToDelete = True
-                                            Exit For
+                                            ' A cancelled dialog moves nothing, and the search
+                                            ' goes on as after No.
+                                            If frmMaint.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                                'Save outstanding changes to database.
+                                                Me.Save()
+                                                IsMaintenanceReadyToDelete = True
+                                                Exit For
+                                            End If
                                         End If
                                     End If 'If CType(objRow.Item("Status")
                                 End If 'If CType(objMACode.Item("RemoveFlag")

@@ -636,13 +636,14 @@ Public Class SignplateData
 
                                 'Display maintenance pop up where the sign is being returned to service from dark or warehouse
                                 Dim frm As New frmMaintRequestToHistory(Me, rMaint)
-                                frm.ShowDialog()
                                 ' Saves the plate and the moved maintenance record before the
-                                ' plate row is deleted.
-                                Me.Save()
-                                MaintenanceMade = True
+                                ' plate row is deleted. A cancelled dialog goes on as after No.
+                                If frm.ShowDialog() = DialogResult.OK Then
+                                    Me.Save()
+                                    MaintenanceMade = True
 
-                                Exit For
+                                    Exit For
+                                End If
                             End If
                         End If
                     End If

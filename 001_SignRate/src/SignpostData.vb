@@ -773,13 +773,15 @@ Public Class SignpostData
                             ' maintenance rows.
                             If MessageBox.Show("The maintenance activity number, " & Row.Item("LocalActivityCode").ToString & ", is a suitable maintenance activity number for delete actions on this inventory." & vbCrLf & "Would you like to move this record from maintenance requests to maintenance history?", "Maintenance record suitable for delete action found", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                 Dim mrth As New frmMaintRequestToHistory(Me, maintenanceRow)
-                                mrth.ShowDialog()
-                                Me.daSignpost.DeleteCommand.Parameters("@DateRemoved").Value = mrth.DataRow.Item("MaintenanceDate")
-                                ' Save here sends the moved maintenance record and any pending
-                                ' signpost edits before the row is deleted.
-                                Save()
-                                hasMaintenance = True
-                                Exit For
+                                ' A cancelled dialog goes on as after No.
+                                If mrth.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                                    Me.daSignpost.DeleteCommand.Parameters("@DateRemoved").Value = mrth.DataRow.Item("MaintenanceDate")
+                                    ' Save here sends the moved maintenance record and any pending
+                                    ' signpost edits before the row is deleted.
+                                    Save()
+                                    hasMaintenance = True
+                                    Exit For
+                                End If
                             End If
                         End If
                     End If

@@ -40,7 +40,7 @@ Public Class UploadData
             MessageBox.Show(String.Format("Error Message: {0}" & vbCrLf & vbCrLf & "Inner Exception:{1}", ex.Message, ex.InnerException), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -262,8 +262,9 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            ' Runs on success and failure alike and closes the client created for this call.
-            sr.Close()
+            ' Runs on success and failure alike and closes the client created for this call. A client
+            ' faulted by a failed call can only be aborted; Close would throw over the handled error.
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -435,7 +436,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -600,7 +601,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -811,7 +812,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -991,7 +992,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -1165,7 +1166,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -1367,7 +1368,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -1545,7 +1546,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -1717,7 +1718,7 @@ Public Class UploadData
             MessageBox.Show("Error")
             bln = False
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln
@@ -1801,7 +1802,7 @@ Public Class UploadData
             MessageBox.Show("Error")
 
         Finally
-            sr.Close()
+            If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
         Return bln

@@ -159,65 +159,68 @@ Public Class frmDownload
             ' If the filter options come back as Nothing, all three lists stay empty, and every
             ' filter string later ends up empty.
             If filterOptions IsNot Nothing Then
-                ' Tables(0), Tables(1) and Tables(2) are taken to be maintenance districts, plate
-                ' types and plate colors. This order must match the columns named below.
-                If filterOptions.Tables(0).Rows.Count > 0 Then
-                    Dim row As DataRow
-                    row = filterOptions.Tables(0).NewRow
-                    row("MaintenanceDistrict") = "All"
-                    ' Index 0 is always the "All" row. The ItemCheck handlers and the filter
-                    ' builders in EndDownload rely on that position.
-                    filterOptions.Tables(0).Rows.InsertAt(row, 0)
+                ' The lists belong to the UI thread, so they are bound there.
+                Me.Invoke(New MethodInvoker(Sub()
+                    ' Tables(0), Tables(1) and Tables(2) are taken to be maintenance districts, plate
+                    ' types and plate colors. This order must match the columns named below.
+                    If filterOptions.Tables(0).Rows.Count > 0 Then
+                        Dim row As DataRow
+                        row = filterOptions.Tables(0).NewRow
+                        row("MaintenanceDistrict") = "All"
+                        ' Index 0 is always the "All" row. The ItemCheck handlers and the filter
+                        ' builders in EndDownload rely on that position.
+                        filterOptions.Tables(0).Rows.InsertAt(row, 0)
 
-                    With Me.lstMaintDist
-                        .DataSource = filterOptions.Tables(0)
-                        .ValueMember = "MaintenanceDistrict"
-                        .DisplayMember = "MaintenanceDistrict"
-                        .SetItemChecked(0, True)
-                    End With
-                    ' The handler is attached only after item 0 is checked, so the initial check
-                    ' does not run the exclusivity logic.
-                    AddHandler lstMaintDist.ItemCheck, AddressOf lstMaintDist_ItemCheck
-                Else
-                    Me.lstMaintDist.Enabled = False
-                End If
+                        With Me.lstMaintDist
+                            .DataSource = filterOptions.Tables(0)
+                            .ValueMember = "MaintenanceDistrict"
+                            .DisplayMember = "MaintenanceDistrict"
+                            .SetItemChecked(0, True)
+                        End With
+                        ' The handler is attached only after item 0 is checked, so the initial check
+                        ' does not run the exclusivity logic.
+                        AddHandler lstMaintDist.ItemCheck, AddressOf lstMaintDist_ItemCheck
+                    Else
+                        Me.lstMaintDist.Enabled = False
+                    End If
 
-                If filterOptions.Tables(1).Rows.Count > 0 Then
-                    Dim row As DataRow
-                    row = filterOptions.Tables(1).NewRow
-                    row("SignPlateTypeID") = -1
-                    row("Description") = "All"
-                    filterOptions.Tables(1).Rows.InsertAt(row, 0)
+                    If filterOptions.Tables(1).Rows.Count > 0 Then
+                        Dim row As DataRow
+                        row = filterOptions.Tables(1).NewRow
+                        row("SignPlateTypeID") = -1
+                        row("Description") = "All"
+                        filterOptions.Tables(1).Rows.InsertAt(row, 0)
 
-                    With Me.lstSignType
-                        .DataSource = filterOptions.Tables(1)
-                        .ValueMember = "SignPlateTypeID"
-                        .DisplayMember = "Description"
-                        .SetItemChecked(0, True)
-                    End With
-                    AddHandler lstSignType.ItemCheck, AddressOf lstRatingGroup_ItemCheck
-                Else
-                    Me.lstSignType.Enabled = False
-                End If
+                        With Me.lstSignType
+                            .DataSource = filterOptions.Tables(1)
+                            .ValueMember = "SignPlateTypeID"
+                            .DisplayMember = "Description"
+                            .SetItemChecked(0, True)
+                        End With
+                        AddHandler lstSignType.ItemCheck, AddressOf lstRatingGroup_ItemCheck
+                    Else
+                        Me.lstSignType.Enabled = False
+                    End If
 
-                If filterOptions.Tables(2).Rows.Count > 0 Then
-                    Dim row As DataRow
-                    row = filterOptions.Tables(2).NewRow
-                    row("SignColorTypeID") = -1
-                    row("Description") = "All"
-                    filterOptions.Tables(2).Rows.InsertAt(row, 0)
+                    If filterOptions.Tables(2).Rows.Count > 0 Then
+                        Dim row As DataRow
+                        row = filterOptions.Tables(2).NewRow
+                        row("SignColorTypeID") = -1
+                        row("Description") = "All"
+                        filterOptions.Tables(2).Rows.InsertAt(row, 0)
 
-                    With Me.lstSignColor
-                        .DataSource = filterOptions.Tables(2)
-                        .ValueMember = "SignColorTypeID"
-                        .DisplayMember = "Description"
-                        .SetItemChecked(0, True)
-                    End With
-                    AddHandler lstSignColor.ItemCheck, AddressOf lstFFC_ItemCheck
-                Else
-                    Me.lstSignColor.Enabled = False
-                End If
+                        With Me.lstSignColor
+                            .DataSource = filterOptions.Tables(2)
+                            .ValueMember = "SignColorTypeID"
+                            .DisplayMember = "Description"
+                            .SetItemChecked(0, True)
+                        End With
+                        AddHandler lstSignColor.ItemCheck, AddressOf lstFFC_ItemCheck
+                    Else
+                        Me.lstSignColor.Enabled = False
+                    End If
 
+                End Sub))
             End If
         End If
     End Sub
@@ -275,6 +278,13 @@ Public Class frmDownload
             Me.pnlFinished.Visible = False
             Me._threadWorking = False
             Timer1.Stop()
+            ' A stage that threw ends the download here with its error, before any next stage.
+            Try
+                CType(r, System.Runtime.Remoting.Messaging.AsyncResult).AsyncDelegate.EndInvoke(r)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Download Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
             ' Each case handles the stage that just finished, not the one it starts, so the case
             ' order differs from the download order. Changing currentStage in the wrong place
             ' would skip or repeat a stage.

@@ -130,6 +130,8 @@ Public MustInherit Class frmInventoryButtons
     Public ReadOnly Property HasChanges() As Boolean
         Get
             Dim iHasChanges As Boolean = False
+            ' A form whose data never loaded has nothing to save.
+            If data Is Nothing Then Return False
 
             If Not data Is Nothing Then
                 If data.DataSet.Tables(0) IsNot Nothing AndAlso data.DataSet.Tables(0).Rows.Count > 0 Then
@@ -368,8 +370,9 @@ Public MustInherit Class frmInventoryButtons
         'validate screen
         SaveInventory()
         ' Validity is checked again here because SaveInventory returns no result. The clone flag
-        ' is cleared and Clone re-enabled only when the form validates.
-        If IsValid() Then
+        ' is cleared and Clone re-enabled only when the form validates and nothing is left
+        ' unsaved, as after a PreSave veto or a failed save.
+        If IsValid() AndAlso Not HasChanges Then
             btnClone.Enabled = True
             _unsavedClone = False        'clear any saved clone flag
         End If

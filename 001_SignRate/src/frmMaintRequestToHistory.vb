@@ -30,12 +30,13 @@ Public Class frmMaintRequestToHistory
         End Get
     End Property
     ''' <summary>
-    ''' Finds the row by reference, not by key. If it is not found, Position is left where it was.
+    ''' Finds the row by reference, not by key, in the table's view that the bindings follow. If it
+    ''' is not found, Position is left where it was.
     ''' </summary>
     Private Sub SynchData()
         Dim index As Integer = 0
-        For Each row As DataRow In _maintenanceInventory.DataSet.Tables("Maintenance").Rows
-            If row Is _rowToEdit Then
+        For Each row As DataRowView In _maintenanceInventory.DataSet.Tables("Maintenance").DefaultView
+            If row.Row Is _rowToEdit Then
                 Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position = index
                 Exit For
             End If
@@ -109,7 +110,7 @@ Public Class frmMaintRequestToHistory
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Commits the row's current values and leaves the row in place. Only DialogResult.Cancel
         ' tells the caller the dialog was cancelled.
-        _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).EndEdit()
+        _rowToEdit.EndEdit()
 
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
@@ -130,22 +131,20 @@ Public Class frmMaintRequestToHistory
         End If
 
         If isValid Then
-            ' Rows(Position) is taken to be the edited row because SynchData set Position from
-            ' that row's index in Rows.
-            _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("Status") = MaintenanceData.StatusType.History
-            _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).EndEdit()
+            _rowToEdit.Item("Status") = MaintenanceData.StatusType.History
+            _rowToEdit.EndEdit()
             ' RowState is read after EndEdit. An Added row is marked for insert only, a Modified
             ' row for update, and an Unchanged row gets no flag.
             If _rowToEdit.RowState = DataRowState.Added Then
-                _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("DeleteFlag") = False
-                _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("UpdateFlag") = False
-                _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("InsertFlag") = True
+                _rowToEdit.Item("DeleteFlag") = False
+                _rowToEdit.Item("UpdateFlag") = False
+                _rowToEdit.Item("InsertFlag") = True
             ElseIf _rowToEdit.RowState = DataRowState.Modified Then
-                _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).Item("UpdateFlag") = True
+                _rowToEdit.Item("UpdateFlag") = True
             End If
             ' Ends the edit again so the flag changes made after the first EndEdit are committed
             ' too.
-            _maintenanceInventory.DataSet.Tables("Maintenance").Rows(Me.BindingContext(_maintenanceInventory.DataSet.Tables("Maintenance")).Position).EndEdit()
+            _rowToEdit.EndEdit()
             Me.DialogResult = DialogResult.OK
             Me.Close()
         End If

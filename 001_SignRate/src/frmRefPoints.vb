@@ -241,7 +241,8 @@ Public Class frmRefPoints
                     ' This counts the road rows bound under the node through fkRefPtNodeRoad.
                     If Me.dgRefPoint.BindingContext(Me.dgRefPoint.DataSource, Me.dgRefPoint.DataMember).Count < 1 Then
                         valid = False
-                        dt.Rows.Add(CType(Me.dgRefPoint.DataSource, DataTable).NewRow)
+                        ' A blank road row under this node, for the user to fill in.
+                        Me.dgRefPoint.BindingContext(Me.dgRefPoint.DataSource, Me.dgRefPoint.DataMember).AddNew()
                         dt.Rows(0).ClearErrors()
                         ' The error on the node row makes dt.HasErrors True below, so the page
                         ' fails validation.

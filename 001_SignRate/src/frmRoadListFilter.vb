@@ -249,8 +249,9 @@ Public Class frmRoadListFilter
             mcboSignPlateType.SelectedIndex = -1
         End While
 
-        ' blnFilterOn was set to False above, so the saved filter becomes "*False".
-        frm.Filter = "*" & frm.FeatureSelector.blnFilterOn
+        ' blnFilterOn was set to False above, so the saved filter becomes "****False", the
+        ' class library's empty filter: the four list sections stay in place, all empty.
+        frm.Filter = "****" & frm.FeatureSelector.blnFilterOn
         frm.tbbFilterOff.Pushed = True
         frm.tbbFilterOn.Pushed = False
 

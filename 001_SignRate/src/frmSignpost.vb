@@ -654,6 +654,8 @@ Public Class frmSignpost
 
             '.  Save the inventory
             SaveInventory()
+            ' The plates need the saved post, so a failed save ends the clone here.
+            If HasChanges Then Exit Sub
 
             '.  Using the sign post id from the step above, have _signpost clone the sign plate data and set all dates to null
             Dim intNewID As Integer

@@ -347,7 +347,7 @@ Public Class SignRateData
             RoadNameRows = _singleRoad.Tables(0).Select(FilterExpr, Sort)
             For looparrayIndex = 0 To RoadNameRows.GetUpperBound(0)
                 mp = CType(RoadNameRows(looparrayIndex).ItemArray(2), Single)
-                RoadLoc = RoadNameRows(0).ItemArray(6).ToString
+                RoadLoc = RoadNameRows(looparrayIndex).ItemArray(6).ToString
                 MpLegCount = RoadNameRows(looparrayIndex).ItemArray(8)
                 ' Using <= means a later row in Priority order wins a tie. dist starts at 1000, so
                 ' if nothing matches, NodeID stays 0 and MileArray stays 0.

@@ -96,6 +96,17 @@ Public Class InventoryTests
         CType(GetType(frmRefPoints).GetMethod("drawMap", BindingFlags.NonPublic Or BindingFlags.Instance), MethodInfo).Invoke(form, Nothing)
         Dim compass As SignRateControlLib.RPCompass = Find(Of SignRateControlLib.RPCompass)(form, "visRefPoint")
         Assert.Equal({"00005", "00012", "00005", "00012"}, {compass.CaptionNorth, compass.CaptionEast, compass.CaptionSouth, compass.CaptionWest})
+
+        ' With its roads removed the node is refused, and a blank road row is offered under it.
+        Dim roads As CurrencyManager = CType(form.BindingContext(grid.DataSource, grid.DataMember), CurrencyManager)
+        roads.RemoveAt(0)
+        roads.RemoveAt(0)
+        Click(form, "btnSave")
+        Click(form, "btnSave")
+        Assert.Equal("Please correct the highlighted fields.", window.sbpValidation.Text)
+        Assert.Equal(1, CType(grid.DataSource, DataTable).Rows.Count)
+        Assert.Equal(1, roads.Count)
+        CType(grid.DataSource, DataTable).DataSet.RejectChanges()
         window.Close()
     End Sub
 
@@ -160,6 +171,65 @@ Public Class InventoryTests
         window.Close()
     End Sub
 
+    Private Shared Function Row(ByVal maintenance As DataTable, ByVal id As Integer) As DataRow
+        Return maintenance.Select("MaintenanceID = " & id, "", DataViewRowState.CurrentRows Or DataViewRowState.Deleted)(0)
+    End Function
+
+    <Fact>
+    Public Sub ASavedMaintenanceRowThatIsClearedStaysMarkedInError()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        ' The grids take focus through the tab order before anything is bound to them.
+        Raise(New DataGridMaintenanceRequest, "OnEnter", EventArgs.Empty)
+        Raise(New DataGridMaintenanceActivity, "OnEnter", EventArgs.Empty)
+        Dim requests As DataGridMaintenanceRequest = Find(Of DataGridMaintenanceRequest)(form, "dgMRequest")
+        Dim history As DataGridMaintenanceActivity = Find(Of DataGridMaintenanceActivity)(form, "dgMActivity")
+        Dim table As DataTable = requests.DataTable
+        Raise(requests, "OnEnter", EventArgs.Empty)
+        Dim request As DataRow = Row(table, 1)
+        request.BeginEdit()
+        request("MaintenanceRequestDate") = DBNull.Value
+        request("RequestComment") = DBNull.Value
+        request("MaintenanceActivityNumberID") = DBNull.Value
+        request.EndEdit()
+        Raise(requests, "OnLeave", EventArgs.Empty)
+        Raise(history, "OnEnter", EventArgs.Empty)
+        Dim done As DataRow = Row(table, 2)
+        done.BeginEdit()
+        For Each column As String In {"MaintenanceTime", "MaintenanceDate", "MaintenanceActivityNumberID", "MaintenanceActivityReasonTypeID", "MaintenanceBy"}
+            done(column) = DBNull.Value
+        Next
+        done.EndEdit()
+        Raise(history, "OnLeave", EventArgs.Empty)
+        Assert.Equal({DataRowState.Modified, DataRowState.Modified}, {request.RowState, done.RowState})
+        Assert.True(request.HasErrors AndAlso done.HasErrors)
+        table.DataSet.RejectChanges()
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RenumberedNewMaintenanceRowsKeepTheEditsAndDeletesBesideThem()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        ' Another form saved a maintenance row since this one was loaded, so the new row's key is taken.
+        TestDatabase.Execute("insert into Maintenance (MaintenanceID, MaintenanceActivityNumberID, MaintenanceDate, Status, SignPlateID) values (3, 2, '2026-12-01 00:00:00', 3, 1)")
+        Dim table As DataTable = Find(Of DataGridMaintenanceRequest)(form, "dgMRequest").DataTable
+        Row(table, 1)("RequestComment") = "Leaning more"
+        Row(table, 2).Delete()
+        Dim added As DataRow = table.NewRow()
+        added("MaintenanceRequestDate") = #12/15/2026#
+        added("MaintenanceActivityNumberID") = 2
+        added("Status") = 1
+        added("SignPostID") = 900
+        table.Rows.Add(added)
+        Click(form, "btnSave")
+        Assert.Equal("Inventory item saved.", window.sbpMessage.Text)
+        Assert.Equal("Leaning more", TestDatabase.Scalar("select RequestComment from Maintenance where MaintenanceID = 1"))
+        Assert.Equal(True, TestDatabase.Scalar("select DeleteFlag from Maintenance where MaintenanceID = 2"))
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where MaintenanceID = 4 and SignPostID = 900"))
+        window.Close()
+    End Sub
+
     <Fact>
     Public Sub MoveToHistoryFlagsOnlyTheChangedColumnsAndOffersTheInspectionDate()
         Dim window As frmMain = Main()
@@ -170,6 +240,22 @@ Public Class InventoryTests
         Click(form, "btnSave")
         Assert.Equal(1L, TestDatabase.Scalar("select count(*) from Maintenance where MaintenanceID = 1 and Status = 3 and MaintenanceDate like '2026-12-14%' and MaintenanceBy = 'Crew 2' and UpdateFlag = 1 and UpdateStatus = 1 and UpdateMaintenanceDate = 1 and coalesce(UpdateWorkOrder, 0) = 0"))
         Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 900 and LastInspection like '2026-12-14%'"))
+        window.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MoveToHistoryEditsTheRequestWhenARowBeforeItIsDeleted()
+        Dim window As frmMain = Main()
+        TestDatabase.Execute("insert into Maintenance (MaintenanceID, MaintenanceActivityNumberID, MaintenanceDate, Status, SignPostID) values (3, 2, '2026-12-01 00:00:00', 3, 900)")
+        Dim form As frmSignpost = Post(window, 900)
+        Dim table As DataTable = Find(Of DataGridMaintenanceRequest)(form, "dgMRequest").DataTable
+        Row(table, 3).Delete()
+        Find(Of TabControl)(form, "tabCtlSignpost").SelectedIndex = 1
+        Answer(History("12/14/2026", "Crew 2"), Press("Yes"))
+        PressCell(Find(Of DataGrid)(form, "dgMRequest"), 0, 0)
+        Assert.Equal({3, 3}, {CInt(Row(table, 1)("Status")), CInt(Row(table, 2)("Status"))})
+        Assert.Equal({"Crew 2", "Crew 4"}, {Row(table, 1)("MaintenanceBy"), Row(table, 2)("MaintenanceBy")})
+        table.DataSet.RejectChanges()
         window.Close()
     End Sub
 
@@ -235,6 +321,18 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub CancellingTheMoveToHistoryLeavesTheRequestAndAsksForTheRemoval()
+        Dim window As frmMain = Main()
+        TestDatabase.Execute("insert into Maintenance (MaintenanceID, MaintenanceActivityNumberID, MaintenanceRequestDate, Status, SignPostID) values (3, 3, '2026-12-10 00:00:00', 1, 900)")
+        Dim form As frmSignpost = Post(window, 900)
+        Answer(Press("Yes"), Press("Yes"), Press("Cancel"), Code("REM - Remove", "btnOk"), History("12/13/2026", "Crew 5"))
+        Click(form, "btnDelete")
+        Assert.Equal(1L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 900 and DeleteFlag = 1 and DateRemoved like '2026-12-13%'"))
+        Assert.Equal(1L, TestDatabase.Scalar("select Status from Maintenance where MaintenanceID = 3"))
+        window.Close()
+    End Sub
+
+    <Fact>
     Public Sub CloneMakesANewPostWithItsPlatesAndAsksForAMilepost()
         Dim window As frmMain = Main()
         Dim form As frmSignpost = Post(window, 900)
@@ -250,6 +348,28 @@ Public Class InventoryTests
         Answer(Press("Yes"))
         window.Close()
         Assert.Equal(0L, TestDatabase.Scalar("select count(*) from SignPosts where SignPostID = 901"))
+    End Sub
+
+    <Fact>
+    Public Sub ACloneWhoseSaveFailsClonesNoPlatesAndStaysUnsaved()
+        Dim window As frmMain = Main()
+        Dim form As frmSignpost = Post(window, 900)
+        TestDatabase.Execute("create trigger refuse before insert on SignPosts begin select raise(abort, 'disk full'); end")
+        ' Each failed save shows the logged error, then its trace.
+        Answer(Press("OK"), Press("OK"))
+        form.ActiveControl = Find(Of Button)(form, "btnClone")
+        Click(form, "btnClone")
+        Assert.Equal(0L, TestDatabase.Scalar("select count(*) from SignPlates where SignPostID <> 900"))
+        Answer(Press("OK"), Press("OK"))
+        Click(form, "btnSave")
+        Assert.True(form.UnsavedClone)
+        Answer(Press("Yes"))
+        window.Close()
+        ' A form whose post never loaded closes as well.
+        Dim empty As New frmSignpost
+        empty.Show()
+        empty.Close()
+        Assert.True(empty.IsDisposed)
     End Sub
 
     <Fact>

@@ -81,7 +81,12 @@ Public Class MainWindowTests
         Assert.True(main.tbbFilterOff.Pushed)
         Assert.False(main.tbbFilterOn.Pushed)
         Assert.Equal(2, Roads(main))
-        Assert.Equal("*False", main.Filter)
+        Assert.Equal("****False", main.Filter)
+        filter.Dispose()
+        filter = New frmRoadListFilter(main, main.Filter)
+        filter.Show()
+        Assert.Equal(0, CType(filter.Controls.Find("mcboMaintDistrict", True)(0), ListBox).SelectedItems.Count)
+        filter.Dispose()
         main.Close()
     End Sub
 

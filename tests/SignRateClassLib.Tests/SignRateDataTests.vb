@@ -4,7 +4,8 @@ Imports Xunit
 Public Class SignRateDataTests
 
     ''' <summary>
-    ''' Road 5 (MAIN ST) from node 1 (START, mp 0) to node 2 (mp 1), where road 12 (OAK AVE) crosses.
+    ''' Road 5 (MAIN ST) from node 1 (START, mp 0) to node 2 (mp 1), where road 12 (OAK AVE) crosses,
+    ''' on to node 3 (mp 2), which has no name and no other road.
     ''' </summary>
     Private Shared Sub SeedRoads()
         TestDatabase.Reset(
@@ -14,7 +15,9 @@ Public Class SignRateDataTests
             "insert into ReferencePointNode (ReferencePointNodeID, NodeName) values (2, 'JUNCTION')",
             "insert into RoadReferencePointNode (ReferencePointNodeID, RoadID, Milepost, RoadName, DirectionAhead, DirectionBack, Priority) values (1, 105, 0, 'MAIN ST', 'N', 'S', 1)",
             "insert into RoadReferencePointNode (ReferencePointNodeID, RoadID, Milepost, RoadName, DirectionAhead, DirectionBack, Priority) values (2, 105, 1, 'MAIN ST', 'N', 'S', 2)",
-            "insert into RoadReferencePointNode (ReferencePointNodeID, RoadID, Milepost, RoadName, DirectionAhead, DirectionBack, Priority) values (2, 112, 3, 'OAK AVE', 'E', 'W', 1)")
+            "insert into RoadReferencePointNode (ReferencePointNodeID, RoadID, Milepost, RoadName, DirectionAhead, DirectionBack, Priority) values (2, 112, 3, 'OAK AVE', 'E', 'W', 1)",
+            "insert into ReferencePointNode (ReferencePointNodeID) values (3)",
+            "insert into RoadReferencePointNode (ReferencePointNodeID, RoadID, Milepost, RoadName, DirectionAhead, DirectionBack, Priority) values (3, 105, 2, 'MAIN ST', 'N', 'S', 3)")
     End Sub
 
     <Fact>
@@ -37,6 +40,7 @@ Public Class SignRateDataTests
     <InlineData(1.0F, "at OAK AVE")>
     <InlineData(0.4F, "0.400 mi. North of START")>
     <InlineData(0.7F, "0.300 mi. South of OAK AVE")>
+    <InlineData(1.9F, "0.900 mi. North of OAK AVE")>
     Public Sub GetLocationNamesTheDistanceDirectionAndCrossingRoad(ByVal milepost As Single, ByVal expected As String)
         SeedRoads()
         SignRateData.GetSingleRoad(5)
