@@ -137,6 +137,10 @@ Public Class FeatureSelector
     Public Sub RefreshRoadList(ByVal whereSQL As String)
         _filterWhere = whereSQL
         _roadList = _featureData.GetRoadList(_roadSort, _filterWhere)
+        ' A failed query has shown its error; the list stays as it was.
+        If _roadList Is Nothing Then Exit Sub
+        ' Binding selects the first road, so the road to keep is read before.
+        Dim road As String = Convert.ToString(RoadNumber)
         lstRoads.DataSource = _roadList.Tables(0).DefaultView
         lstRoads.DisplayMember = _roadList.Tables(0).Columns(1).ToString
         lstRoads.ValueMember = _roadList.Tables(0).Columns(0).ToString
@@ -145,7 +149,7 @@ Public Class FeatureSelector
 
 
         Try
-            lstRoads.SelectedIndex = findRoad(Convert.ToString(RoadNumber))
+            lstRoads.SelectedIndex = findRoad(road)
         Catch
             lstRoads.SelectedIndex = -1
         End Try
@@ -153,12 +157,14 @@ Public Class FeatureSelector
 
     Public Sub RefreshRoadList()
         _roadList = _featureData.GetRoadList(_roadSort)
+        If _roadList Is Nothing Then Exit Sub
+        Dim road As String = Convert.ToString(RoadNumber)
         lstRoads.DataSource = _roadList.Tables(0).DefaultView
         lstRoads.DisplayMember = _roadList.Tables(0).Columns(1).ToString
         lstRoads.ValueMember = _roadList.Tables(0).Columns(0).ToString
         lstRoads.ForeColor = Color.Black
         Try
-            lstRoads.SelectedIndex = findRoad(Convert.ToString(RoadNumber))
+            lstRoads.SelectedIndex = findRoad(road)
         Catch
             lstRoads.SelectedIndex = -1
         End Try
@@ -170,6 +176,7 @@ Public Class FeatureSelector
 
     Public Sub RefreshRoadList(ByVal RdNumber As Integer)
         _roadList = _featureData.GetRoadList(_roadSort)
+        If _roadList Is Nothing Then Exit Sub
         lstRoads.DataSource = _roadList.Tables(0).DefaultView
         _roadNumber = RdNumber
         lstRoads.DisplayMember = _roadList.Tables(0).Columns(1).ToString
@@ -201,6 +208,8 @@ Public Class FeatureSelector
         trvFeatures.Sorted = False
 
         _featureList = _featureData.GetFeatureList(RoadNumber)
+        ' A failed load has shown its error and leaves the tree empty.
+        If _featureList Is Nothing Then trvFeatures.EndUpdate() : Exit Sub
 
         For Each featureRow In _featureList.Tables(0).Rows
             tableName = featureRow(0).ToString

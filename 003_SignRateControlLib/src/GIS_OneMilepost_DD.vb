@@ -86,12 +86,11 @@ Public Class GIS_OneMilepost_DD
         _z = z
         _spatialID = spatialID
 
-        ' Zero counts as no value here, so the box is left as it was rather than cleared.
-        If _y <> 0 Then Me.txtLatitude.Text = _y.ToString
-        If _x <> 0 Then Me.txtLongitude.Text = _x.ToString
-        ' spatialID must not be Nothing, since ToString is called on it.
-        Me.txtSpatialID.Text = _spatialID.ToString
-        If _z <> 0 Then Me.txtZ.Text = Format(_z, "#0.000")
+        ' Zero counts as no value here, and shows an empty box.
+        Me.txtLatitude.Text = If(_y <> 0, _y.ToString, "")
+        Me.txtLongitude.Text = If(_x <> 0, _x.ToString, "")
+        Me.txtSpatialID.Text = _spatialID
+        Me.txtZ.Text = If(_z <> 0, Format(_z, "#0.000"), "")
 
     End Sub
     Private Sub Control_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLongitude.Leave, txtLatitude.Leave, txtSpatialID.Leave, txtZ.Leave

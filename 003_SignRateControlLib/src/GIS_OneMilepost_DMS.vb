@@ -101,11 +101,11 @@ Public Class GIS_OneMilepost_DMS
         _z = z
         _spatialID = spatialID
 
-        ' Zero counts as no value here, so the boxes are left as they were.
-        If _y <> 0 Then ShowDegreesMinutesSeconds(_y, Me.txtLatDegrees, Me.txtLatMinutes, Me.txtLatSeconds)
-        If _x <> 0 Then ShowDegreesMinutesSeconds(_x, Me.txtLongDegrees, Me.txtLongMinutes, Me.txtLongSeconds)
+        ' Zero counts as no value here, and shows empty boxes.
+        If _y <> 0 Then ShowDegreesMinutesSeconds(_y, Me.txtLatDegrees, Me.txtLatMinutes, Me.txtLatSeconds) Else Me.txtLatDegrees.Text = "" : Me.txtLatMinutes.Text = "" : Me.txtLatSeconds.Text = ""
+        If _x <> 0 Then ShowDegreesMinutesSeconds(_x, Me.txtLongDegrees, Me.txtLongMinutes, Me.txtLongSeconds) Else Me.txtLongDegrees.Text = "" : Me.txtLongMinutes.Text = "" : Me.txtLongSeconds.Text = ""
         Me.txtSpatialID.Text = _spatialID
-        If _z <> 0 Then Me.txtZ.Text = Format(_z, "#0.000")
+        Me.txtZ.Text = If(_z <> 0, Format(_z, "#0.000"), "")
     End Sub
 
     Private Sub Control_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSpatialID.Leave, txtLatDegrees.Leave, txtLatMinutes.Leave, txtLatSeconds.Leave, txtLongDegrees.Leave, txtLongMinutes.Leave, txtLongSeconds.Leave, txtZ.Leave

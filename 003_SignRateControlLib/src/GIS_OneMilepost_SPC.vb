@@ -84,10 +84,10 @@ Public Class GIS_OneMilepost_SPC
         _z = z
         _spatialID = spatialID
 
-        ' A zero coordinate leaves whatever text the box already holds.
-        If _x <> 0 Then txtX.Text = Format(CDec(_x), "#0.000")
-        If _y <> 0 Then txtY.Text = Format(CDec(_y), "#0.000")
-        If _z <> 0 Then txtZ.Text = Format(CDec(_z), "#0.000")
+        ' A zero coordinate counts as none and shows an empty box.
+        txtX.Text = If(_x <> 0, Format(CDec(_x), "#0.000"), "")
+        txtY.Text = If(_y <> 0, Format(CDec(_y), "#0.000"), "")
+        txtZ.Text = If(_z <> 0, Format(CDec(_z), "#0.000"), "")
         txtSpatialID.Text = _spatialID
     End Sub
 

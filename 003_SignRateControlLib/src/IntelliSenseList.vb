@@ -246,9 +246,9 @@ Partial Public Class IntelliSenseList
             Me.tipForm.Width = CInt(IIf(textSize > MAX_TIP_WIDTH, MAX_TIP_WIDTH, textSize))
             Me.tipForm.Height = CInt(IIf(textSize > MAX_TIP_WIDTH, ((textSize / MAX_TIP_WIDTH) + 3) * itemHeight, itemHeight))
             Me.tipForm.Location = Me.Location
-            ' The vertical offset comes from the item's index, listItemIndex * ItemHeight, plus
-            ' TOP_BUFFER.
-            Me.tipForm.Top = Me.tipForm.Top + ((listItemIndex * itemHeight) + TOP_BUFFER)
+            ' The vertical offset comes from the item's place among the visible items,
+            ' (listItemIndex - TopIndex) * ItemHeight, plus TOP_BUFFER.
+            Me.tipForm.Top = Me.tipForm.Top + (((listItemIndex - Me.lstItems.TopIndex) * itemHeight) + TOP_BUFFER)
             Me.tipForm.Left = Me.tipForm.Left + (Me.Width + LEFT_BUFFER)
             tipLabel = New Label()
             tipLabel.Text = Me.tipDataRowView.Item("Description").ToString

@@ -302,7 +302,10 @@ Public Class IntelliSenseTextBox
             Dim foundATm As Integer
             foundATm = myDV.Find(txtResult.Text)
             If foundATm = -1 And txtResult.Text.Length > 0 Then
+                ' Reverting is no typing, so the suggestion list stays closed.
+                RemoveHandler txtResult.TextChanged, AddressOf txtResult_TextChanged
                 txtResult.Text = _orgCode
+                AddHandler txtResult.TextChanged, AddressOf txtResult_TextChanged
             End If
             myDV = Nothing
         End If

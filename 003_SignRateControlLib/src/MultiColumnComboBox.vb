@@ -59,29 +59,30 @@ Public Class MultiColumnComboBox
             showString = ""
         Else
             ' For a DataView, the index follows the view's sort and filter.
-            If DataSource.GetType Is GetType(System.Data.DataTable) Then
+            If TypeOf DataSource Is System.Data.DataTable Then
                 showString = CType(DataSource, DataTable).Rows(e.Index).Item(CodeMember).ToString
-            ElseIf DataSource.GetType Is GetType(System.Data.DataView) Then
+            ElseIf TypeOf DataSource Is System.Data.DataView Then
                 showString = CType(DataSource, DataView).Item(e.Index).Item(CodeMember).ToString
             Else
-                myPropertyInfo = DataSource.GetType().GetProperty(CodeMember)
-                showString = CStr(myPropertyInfo.GetValue(DataSource, Nothing))
+                myPropertyInfo = Items(e.Index).GetType().GetProperty(CodeMember)
+                showString = CStr(myPropertyInfo.GetValue(Items(e.Index), Nothing))
             End If
         End If
-        _selectedCode = showString
+        ' Every item is drawn here; only the selected one gives the selected code.
+        If e.Index = SelectedIndex Then _selectedCode = showString
 
         ' Populate the selected display member.
         Dim displayString As String
         If DisplayMember Is Nothing Then
             displayString = ""
         Else
-            If DataSource.GetType Is GetType(System.Data.DataTable) Then
+            If TypeOf DataSource Is System.Data.DataTable Then
                 displayString = CType(DataSource, DataTable).Rows(e.Index).Item(DisplayMember).ToString
-            ElseIf DataSource.GetType Is GetType(System.Data.DataView) Then
+            ElseIf TypeOf DataSource Is System.Data.DataView Then
                 displayString = CType(DataSource, DataView).Item(e.Index).Item(DisplayMember).ToString
             Else
-                myPropertyInfo = DataSource.GetType().GetProperty(DisplayMember)
-                displayString = CStr(myPropertyInfo.GetValue(DataSource, Nothing))
+                myPropertyInfo = Items(e.Index).GetType().GetProperty(DisplayMember)
+                displayString = CStr(myPropertyInfo.GetValue(Items(e.Index), Nothing))
             End If
         End If
 

@@ -53,13 +53,13 @@ Public Class MultiColumnListBox
         If CodeMember Is Nothing Then
             showString = ""
         Else
-            If DataSource.GetType Is GetType(System.Data.DataTable) Then
+            If TypeOf DataSource Is System.Data.DataTable Then
                 showString = CType(DataSource, DataTable).Rows(e.Index).Item(CodeMember).ToString
-            ElseIf DataSource.GetType Is GetType(System.Data.DataView) Then
+            ElseIf TypeOf DataSource Is System.Data.DataView Then
                 showString = CType(DataSource, DataView).Item(e.Index).Item(CodeMember).ToString
             Else
-                myPropertyInfo = DataSource.GetType().GetProperty(CodeMember)
-                showString = CStr(myPropertyInfo.GetValue(DataSource, Nothing))
+                myPropertyInfo = Items(e.Index).GetType().GetProperty(CodeMember)
+                showString = CStr(myPropertyInfo.GetValue(Items(e.Index), Nothing))
             End If
         End If
 
@@ -68,13 +68,13 @@ Public Class MultiColumnListBox
         If DisplayMember Is Nothing Then
             displayString = ""
         Else
-            If DataSource.GetType Is GetType(System.Data.DataTable) Then
+            If TypeOf DataSource Is System.Data.DataTable Then
                 displayString = CType(DataSource, DataTable).Rows(e.Index).Item(DisplayMember).ToString
-            ElseIf DataSource.GetType Is GetType(System.Data.DataView) Then
+            ElseIf TypeOf DataSource Is System.Data.DataView Then
                 displayString = CType(DataSource, DataView).Item(e.Index).Item(DisplayMember).ToString
             Else
-                myPropertyInfo = DataSource.GetType().GetProperty(DisplayMember)
-                displayString = CStr(myPropertyInfo.GetValue(DataSource, Nothing))
+                myPropertyInfo = Items(e.Index).GetType().GetProperty(DisplayMember)
+                displayString = CStr(myPropertyInfo.GetValue(Items(e.Index), Nothing))
             End If
         End If
 

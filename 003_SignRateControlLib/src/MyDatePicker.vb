@@ -8,7 +8,7 @@ Public Class MyDatePicker
 
     Private _date As String
 
-    Public Shared Event ValueChanged()
+    Public Event ValueChanged()
 
     Private tp As New System.Windows.Forms.ToolTip
 

@@ -31,9 +31,10 @@ Public Class OrderingListBox
         If Not IsNothing(Me.orderListBox.DataSource) AndAlso (Me.orderListBox.DataSource.GetType Is GetType(DataView)) And (Not IsNothing(_orderMember)) Then
             Dim ListView As DataView = CType(Me.orderListBox.DataSource, DataView)
             ' Each row's order value becomes its position in the view, so a three-row view ends up
-            ' with 0, 1, 2.
+            ' with 0, 1, 2. The rows are taken first, as each write may sort the view anew.
+            Dim rows() As DataRow = (From view As DataRowView In ListView Select view.Row).ToArray()
             For index As Integer = ListView.Count - 1 To 0 Step -1
-                ListView(index).Row(Me.OrderMember) = index
+                rows(index)(Me.OrderMember) = index
             Next
             Me.BindingContext(ListView).EndCurrentEdit()
         End If

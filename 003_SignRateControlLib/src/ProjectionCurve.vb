@@ -31,10 +31,11 @@ Public Class ProjectionCurve
             pointRatiosValid = False 'need to regen points
         End Set
     End Property
-    Private _startYear As Int32 = 1952
+    ' Nothing until set, so the data's first year is taken; 1952 until then.
+    Private _startYear As Int32?
     Public Property startyear() As Int32
         Get
-            Return _startYear
+            Return If(_startYear, 1952)
         End Get
         Set(ByVal Value As Int32)
             _startYear = Value
@@ -43,10 +44,10 @@ Public Class ProjectionCurve
             Invalidate()
         End Set
     End Property
-    Private _endYear As Int32 = 2003
+    Private _endYear As Int32?
     Public Property endyear() As Int32
         Get
-            Return _endYear
+            Return If(_endYear, 2003)
         End Get
         Set(ByVal Value As Int32)
             _endYear = Value

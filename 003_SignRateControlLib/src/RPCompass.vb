@@ -41,7 +41,7 @@ Public Class RPCompass
     ''' </summary>
     Public Property CaptionNorth() As String
         Get
-            Return _Ntext.ToString
+            Return _Ntext
         End Get
         Set(ByVal Value As String)
             _Ntext = Value
@@ -50,7 +50,7 @@ Public Class RPCompass
 
     Public Property CaptionNE() As String
         Get
-            Return _NEtext.ToString
+            Return _NEtext
         End Get
         Set(ByVal Value As String)
             _NEtext = Value
@@ -59,7 +59,7 @@ Public Class RPCompass
 
     Public Property CaptionEast() As String
         Get
-            Return _Etext.ToString
+            Return _Etext
         End Get
         Set(ByVal Value As String)
             _Etext = Value
@@ -67,7 +67,7 @@ Public Class RPCompass
     End Property
     Public Property CaptionSE() As String
         Get
-            Return _SEtext.ToString
+            Return _SEtext
         End Get
         Set(ByVal Value As String)
             _SEtext = Value
@@ -75,7 +75,7 @@ Public Class RPCompass
     End Property
     Public Property CaptionSouth() As String
         Get
-            Return _Stext.ToString
+            Return _Stext
         End Get
         Set(ByVal Value As String)
             _Stext = Value
@@ -83,7 +83,7 @@ Public Class RPCompass
     End Property
     Public Property CaptionSW() As String
         Get
-            Return _SWtext.ToString
+            Return _SWtext
         End Get
         Set(ByVal Value As String)
             _SWtext = Value
@@ -91,7 +91,7 @@ Public Class RPCompass
     End Property
     Public Property CaptionWest() As String
         Get
-            Return _Wtext.ToString
+            Return _Wtext
         End Get
         Set(ByVal Value As String)
             _Wtext = Value
@@ -99,7 +99,7 @@ Public Class RPCompass
     End Property
     Public Property CaptionNW() As String
         Get
-            Return _NWtext.ToString
+            Return _NWtext
         End Get
         Set(ByVal Value As String)
             _NWtext = Value

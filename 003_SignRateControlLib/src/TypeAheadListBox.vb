@@ -31,6 +31,7 @@ Public Class TypeAheadListBox
         End Get
         Set(ByVal Value As Integer)
             _interval = Value
+            _timer.Interval = Value
         End Set
     End Property
 
@@ -58,6 +59,8 @@ Public Class TypeAheadListBox
         InitializeComponent()
         ' Fires once per pause rather than repeating.
         _timer.AutoReset = False
+        ' Elapsed is raised on the list's own thread, as the change it stands for.
+        _timer.SynchronizingObject = Me
     End Sub
 
     Private Sub TypeAheadListBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
@@ -99,7 +102,7 @@ Public Class TypeAheadListBox
                 _acceptKeysInBuffer = True
                 _bufferSelectedIndexChange = False
                 _timer.Stop()
-                SelectedIndex = 0
+                If Items.Count > 0 Then SelectedIndex = 0
             Case Else
                 'Gosh, more sophisticated logic!
                 If _lastKeypress = Nothing OrElse _
@@ -241,7 +244,7 @@ Public Class TypeAheadListBox
         OnSelectedIndexChanged(New EventArgs)
     End Sub
 
-    Protected Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+    Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
         ' The first change after typing only starts the timer. Any other change is raised
         ' directly.
         If _bufferSelectedIndexChange Then

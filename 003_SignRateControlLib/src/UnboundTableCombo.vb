@@ -5,8 +5,10 @@ Public Class UnboundTableCombo
    'property is always -1 until something is displayed!
 
    Public Sub InitList(ByVal dView As DataView, ByVal DisplayMember As String)
-      ' Only the view's underlying table is read, so the view's filter and sort are not applied.
-      Call InitList(dView.Table, DisplayMember)
+      ' The rows the view shows, in its order.
+      For Each oRow As DataRowView In dView
+         Items.Add(oRow.Item(DisplayMember))
+      Next
    End Sub
 
    Public Sub InitList(ByVal dTable As DataTable, ByVal DisplayMember As String)

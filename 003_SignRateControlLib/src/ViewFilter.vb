@@ -92,6 +92,8 @@ Public Class ViewFilter
     End Sub
 
     Private Sub UpdateRowFilter()
+        ' With the data source set to Nothing there is no view to filter.
+        If _dataView Is Nothing Then Exit Sub
         Dim dc As DataColumn
         Dim dtype As Type
         Try

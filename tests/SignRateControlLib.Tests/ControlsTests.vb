@@ -33,6 +33,9 @@ Public Class ControlsTests
         Assert.Null(Entered(panel, "txtLatitude", "1234.5"))
         Assert.True(panel.HasErrors)
         Assert.Equal(Color.Yellow, Box(panel, "txtLatitude").BackColor)
+        ' Bound to a record with no coordinates and no spatial ID, the boxes empty.
+        panel.SetBinding(0D, 0D, 0D, Nothing)
+        Assert.Equal({"", "", ""}, {Box(panel, "txtLongitude").Text, Box(panel, "txtSpatialID").Text, Box(panel, "txtZ").Text})
     End Sub
 
     <Fact>
@@ -43,6 +46,8 @@ Public Class ControlsTests
         Assert.Equal("654321.000", Box(panel, "txtY").Text)
         Assert.Null(Entered(panel, "txtX", "1.2345"))
         Assert.True(panel.HasErrors)
+        panel.SetBinding(0D, 0D, 0D, "B")
+        Assert.Equal({"", ""}, {Box(panel, "txtX").Text, Box(panel, "txtY").Text})
     End Sub
 
     <Fact>
@@ -160,6 +165,12 @@ Public Class ControlsTests
         Raise(picker, "txtDate_Leave", EventArgs.Empty)
         Assert.Equal(day.ToShortDateString(), picker.Value)
         Assert.NotNull(CType(Box(picker, "btnDate"), Button).Image)
+        ' Another picker's change is its own.
+        Dim other As New MyDatePicker
+        Dim heard As Integer = 0
+        AddHandler other.ValueChanged, Sub() heard += 1
+        picker.Value = "3/5/2026"
+        Assert.Equal(0, heard)
     End Sub
 
     <Fact>
@@ -178,6 +189,8 @@ Public Class ControlsTests
         filter.AddColumn("RoadNumber", "Number")
         filter.RemoveColumn("Name")
         Assert.Equal({"Number"}, CType(Box(filter, "cboFilterColumn"), ComboBox).Items.Cast(Of Object)().ToArray())
+        filter.DataSource = Nothing
+        Box(filter, "txtFilter").Text = "12"
     End Sub
 
     <Fact>
@@ -213,6 +226,11 @@ Public Class ControlsTests
         list.SelectedIndex = 0
         ordering.GetType().GetMethod("scrollArrows_Scroll", BindingFlags.NonPublic Or BindingFlags.Instance) _
             .Invoke(ordering, {ordering, New ScrollEventArgs(ScrollEventType.SmallIncrement, 0)})
+        Assert.Equal({1, 0}, {items.Rows(0)("SortOrder"), items.Rows(1)("SortOrder")})
+        ' A view sorted by the order column is numbered in the order it shows.
+        items.Rows(0)("SortOrder") = 7
+        items.Rows(1)("SortOrder") = 3
+        list.DataSource = New DataView(items, "", "SortOrder", DataViewRowState.CurrentRows)
         Assert.Equal({1, 0}, {items.Rows(0)("SortOrder"), items.Rows(1)("SortOrder")})
     End Sub
 End Class

@@ -68,6 +68,10 @@ Public Class FeatureSelectorTests
         selector.RefreshRoadList()
         Assert.Equal({"00012 - OAK AVE", "00007 - unknown", "00005 - MAIN ST"}, Roads(selector))
         Assert.Equal(2, selector.findRoad("5"))
+        ' A refresh keeps the road the user chose.
+        CType(selector.Controls.Find("lstRoads", True)(0), ListBox).SelectedIndex = 1
+        selector.RefreshRoadList()
+        Assert.Equal(7, selector.RoadNumber)
         selector.RefreshRoadList("WHERE RL.MaintenanceDistrict = 3")
         Assert.Equal({"00005 - MAIN ST"}, Roads(selector))
         Assert.Equal(-1, selector.findRoad("12"))
