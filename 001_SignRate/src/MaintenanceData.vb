@@ -314,13 +314,12 @@ Public Class MaintenanceData
                         'Value has changed so needs to be updated
                         .Item(updateColumnName) = True
                     End If
-                ' Option Compare Text makes this comparison case-insensitive, so changing "abc" to
-                ' "ABC" is not flagged as a change.
+                ' String.Equals tells case apart, so changing "abc" to "ABC" is flagged.
                 Case DataType.Str
                     If (.Item(columnName, DataRowVersion.Original) Is DBNull.Value OrElse .Item(columnName) Is DBNull.Value) AndAlso .Item(columnName, DataRowVersion.Original) Is .Item(columnName) Then
                         'If both null keep current value in 
                         'update flag so there is no change
-                    ElseIf (Not .Item(columnName, DataRowVersion.Original) Is DBNull.Value AndAlso Not .Item(columnName) Is DBNull.Value) AndAlso CStr(.Item(columnName, DataRowVersion.Original)) = CStr(.Item(columnName)) Then
+                    ElseIf (Not .Item(columnName, DataRowVersion.Original) Is DBNull.Value AndAlso Not .Item(columnName) Is DBNull.Value) AndAlso String.Equals(CStr(.Item(columnName, DataRowVersion.Original)), CStr(.Item(columnName))) Then
                         'If both values equal then current value is ok, keep as is
                     Else
                         'Value has changed so needs to be updated

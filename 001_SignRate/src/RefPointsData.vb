@@ -96,6 +96,7 @@ Public Class RefPointsData
     '*******************************************************************************************************************************************************************
 
     Public Sub New(ByVal dataset As DataSet, ByVal referencePointNodeID As Integer)
+        _dsRefPoint = dataset
         _referencePointID = referencePointNodeID
         ' The adapters must be built first, because InitDataSet sets their parameters.
         Try : InitRefPtAdapter()

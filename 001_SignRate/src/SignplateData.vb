@@ -442,7 +442,7 @@ Public Class SignplateData
                     If (.Item(columnName, DataRowVersion.Original) Is DBNull.Value AndAlso Not (.Item(columnName) Is DBNull.Value)) _
                             OrElse (Not (.Item(columnName, DataRowVersion.Original) Is DBNull.Value) AndAlso (.Item(columnName) Is DBNull.Value)) _
                             OrElse ((Not (.Item(columnName, DataRowVersion.Original) Is DBNull.Value) AndAlso Not (.Item(columnName) Is DBNull.Value)) _
-                                    AndAlso (CType(.Item(columnName, DataRowVersion.Original), String) <> CType(.Item(columnName), String))) Then
+                                    AndAlso Not String.Equals(CType(.Item(columnName, DataRowVersion.Original), String), CType(.Item(columnName), String))) Then
 
                         .Item(updateColumnName) = True
                     End If

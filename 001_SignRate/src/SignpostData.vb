@@ -550,7 +550,7 @@ Public Class SignpostData
                         ElseIf .Item("SideOfRoad", DataRowVersion.Original) Is DBNull.Value OrElse .Item("SideOfRoad") Is DBNull.Value Then
                             ' They are not both nulls, so we need to check for one being null.  If one is null then we know the values are different.
                             .Item("UpdateSideOfRoad") = True
-                        ElseIf CType(.Item("SideOfRoad", DataRowVersion.Original), String) <> CType(.Item("SideOfRoad"), String) Then
+                        ElseIf Not String.Equals(CType(.Item("SideOfRoad", DataRowVersion.Original), String), CType(.Item("SideOfRoad"), String)) Then
                             ' Since neither is a null and, they are different we need to set the update flag.
                             .Item("UpdateSideOfRoad") = True
                         End If
@@ -685,7 +685,7 @@ Public Class SignpostData
                         ElseIf .Item("SpatialID", DataRowVersion.Original) Is DBNull.Value OrElse .Item("SpatialID") Is DBNull.Value Then
                             ' They are not both nulls, so we need to check for one being null.  If one is null then we know the values are different.
                             .Item("UpdateSpatialID") = True
-                        ElseIf CType(.Item("SpatialID", DataRowVersion.Original), String) <> CType(.Item("SpatialID"), String) Then
+                        ElseIf Not String.Equals(CType(.Item("SpatialID", DataRowVersion.Original), String), CType(.Item("SpatialID"), String)) Then
                             ' Since neither is a null and, they are different we need to set the update flag.
                             .Item("UpdateSpatialID") = True
                         End If
@@ -699,7 +699,7 @@ Public Class SignpostData
                         ElseIf .Item("DistanceRequirement", DataRowVersion.Original) Is DBNull.Value OrElse .Item("DistanceRequirement") Is DBNull.Value Then
                             ' They are not both nulls, so we need to check for one being null.  If one is null then we know the values are different.
                             .Item("UpdateDistanceRequirement") = True
-                        ElseIf CType(.Item("DistanceRequirement", DataRowVersion.Original), String) <> CType(.Item("DistanceRequirement"), String) Then
+                        ElseIf Not String.Equals(CType(.Item("DistanceRequirement", DataRowVersion.Original), String), CType(.Item("DistanceRequirement"), String)) Then
                             ' Since neither is a null and, they are different we need to set the update flag.
                             .Item("UpdateDistanceRequirement") = True
                         End If
@@ -713,7 +713,7 @@ Public Class SignpostData
                         ElseIf .Item("Comment", DataRowVersion.Original) Is DBNull.Value OrElse .Item("Comment") Is DBNull.Value Then
                             ' They are not both nulls, so we need to check for one being null.  If one is null then we know the values are different.
                             .Item("UpdateComment") = True
-                        ElseIf CType(.Item("Comment", DataRowVersion.Original), String) <> CType(.Item("Comment"), String) Then
+                        ElseIf Not String.Equals(CType(.Item("Comment", DataRowVersion.Original), String), CType(.Item("Comment"), String)) Then
                             ' Since neither is a null and, they are different we need to set the update flag.
                             .Item("UpdateComment") = True
                         End If

@@ -152,7 +152,7 @@ Public MustInherit Class frmInventoryButtons
                             ' so rejecting the copy yields the values as last loaded or saved
                             ' without touching the bound table.
                             dtOriginal.RejectChanges()          '(Undo the modification to get the original row values to compare against)
-                            Dim drOld As DataRow = dtOriginal.Rows(0)
+                            Dim drOld As DataRow = dtOriginal.Rows(dtOriginal.Rows.Count - 1)
                             For Each col As DataColumn In dtModified.Columns
                                 If dr.Item(col.ColumnName) Is DBNull.Value Then
                                     If Not drOld.Item(col.ColumnName) Is DBNull.Value Then iHasChanges = True 'null and not null, must be different

@@ -119,8 +119,8 @@ Public MustInherit Class frmInventoryMilePost
                     valid = False
                 End If
                 ' Reached only when the milepost passed IsNumeric, so CDbl gets numeric text. The
-                ' test is strict, so 999.999 itself is rejected.
-                If Not SetControlValid(txtMilePost, CDbl(txtMilePost.Text) < 999.999, "Milepost must be less than 999.999") Then
+                ' upper test is strict, so 999.999 itself is rejected, and so is a negative milepost.
+                If Not SetControlValid(txtMilePost, CDbl(txtMilePost.Text) >= 0 AndAlso CDbl(txtMilePost.Text) < 999.999, "Milepost must be 0 - 999.999") Then
                     valid = False
                 End If
             Else

@@ -49,11 +49,10 @@ Public MustInherit Class frmInventorySegment
             Else : roadNumber = Nothing
             End If
 
-            ' Non-numeric milepost text leaves milePost at 0.0, which passes ">= 0", so the lookup
-            ' runs at milepost 0.
+            ' Non-numeric milepost text gives -1, which fails ">= 0", so no lookup runs.
             If IsNumeric(txtFromMilepost.Text) Then
                 milePost = CSng(txtFromMilepost.Text)
-            Else : milePost = Nothing
+            Else : milePost = -1
             End If
 
             If roadNumber > 0 And milePost >= 0.0 Then

@@ -351,7 +351,8 @@ Public Class frmRoadListFilter
 
         Dim MaxPos As Integer = lst.Items.Count - 1
         Dim SelectedSize As Integer = Filter.Length - 1
-        Dim SelectedIndexes(Filter.Length - 1) As Integer
+        ' -1 marks a saved id that no row matches any more.
+        Dim SelectedIndexes() As Integer = Enumerable.Repeat(-1, Filter.Length).ToArray()
         Dim i As Integer
         Dim Pos As Integer
         ' For each saved id, every row is selected alone and its value compared. This costs ids ×
@@ -375,7 +376,7 @@ Public Class frmRoadListFilter
             lst.SelectedIndex = -1
         End While
         For i = 0 To SelectedIndexes.Length - 1
-            If SelectedIndexes(i) <= (lst.Items.Count - 1) Then
+            If SelectedIndexes(i) >= 0 AndAlso SelectedIndexes(i) <= (lst.Items.Count - 1) Then
                 lst.SelectedIndex = SelectedIndexes(i)
             End If
         Next

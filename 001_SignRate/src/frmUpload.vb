@@ -130,6 +130,9 @@ Public Class frmUpload
         'show the progress bar MODAL. and start the timer
         '===============================================
         ProgressBar1.Value = 0
+        ' Each stage counts its own records.
+        processed = 0
+        total = 0
         pnlProgress.Dock = DockStyle.Fill
         ' Centres the label and bar on the form, with the label 4 pixels above the bar. For
         ' example, a form Width of 800 and a bar Width of 130 give Left = 400 - 65 = 335.

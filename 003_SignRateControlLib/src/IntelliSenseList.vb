@@ -150,6 +150,7 @@ Partial Public Class IntelliSenseList
 
     Private Sub DataSourceView_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles DataSourceView.ListChanged
 
+        RemoveHandler lstItems.Invalidated, AddressOf lstItems_Invalidated
         AddHandler lstItems.Invalidated, AddressOf lstItems_Invalidated
 
     End Sub

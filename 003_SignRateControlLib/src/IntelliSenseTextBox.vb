@@ -45,8 +45,10 @@ Public Class IntelliSenseTextBox
             End If
         End Get
         Set(ByVal Value As String)
-            ' Nothing drops the tooltip entirely; the getter then returns an empty string.
+            ' Nothing drops the tooltip entirely, off the box too; the getter then returns an empty
+            ' string.
             If Value Is Nothing Then
+                If tip IsNot Nothing Then tip.Dispose()
                 tip = Nothing
             Else
                 If tip Is Nothing Then tip = New ToolTip
@@ -80,7 +82,8 @@ Public Class IntelliSenseTextBox
         ' swallowed.
         Static handleArrowKeys As Boolean = True
         Dim handled As Boolean = False
-        Select Case CType(m.WParam.ToInt32, Keys)
+        ' Only key messages carry a key; a character message with the same number is typing.
+        Select Case If(m.Msg = &H102, Keys.None, CType(m.WParam.ToInt32, Keys))
 
             Case Keys.Escape
                 toggleIntelliSense(False)

@@ -161,14 +161,14 @@ Public Class ProjectionCurve
 
         'draw liens on bottom of must repair and should repair areas
         e.Graphics.DrawLine(Pens.Gray, dMargin, (height * _must) + dMargin, _
-            width, (height * _must) + dMargin)
+            width + dMargin, (height * _must) + dMargin)
         e.Graphics.DrawLine(Pens.Gray, dMargin, (height * _should) + dMargin, _
-            width, (height * _should) + dMargin)
+            width + dMargin, (height * _should) + dMargin)
         ' A white line one pixel under each gray one gives an etched look.
         e.Graphics.DrawLine(Pens.White, dMargin, (height * _must) + dMargin + 1, _
-            width, (height * _must) + dMargin + 1)
+            width + dMargin, (height * _must) + dMargin + 1)
         e.Graphics.DrawLine(Pens.White, dMargin, (height * _should) + dMargin + 1, _
-            width, (height * _should) + dMargin + 1)
+            width + dMargin, (height * _should) + dMargin + 1)
 
 
         'draw must repair label

@@ -102,11 +102,11 @@ Public Class ViewFilter
                 dc = _dataView.Table.Columns(CType(Columns(cboFilterColumn.Text), String))
                 dtype = dc.DataType
                 If dtype Is GetType(String) Then
-                    ' For example, "12" on a text column gives "RoadNumber like '%12%'", and on an
-                    ' integer column it gives "RoadNumber = 12".
-                    _dataView.RowFilter = String.Format("{0} like '%{1}%'", dc.ColumnName, txtFilter.Text)
+                    ' For example, "12" on a text column gives "[RoadNumber] like '%12%'", and on an
+                    ' integer column it gives "[RoadNumber] = 12". Quotes in the text are doubled.
+                    _dataView.RowFilter = String.Format("[{0}] like '%{1}%'", dc.ColumnName, txtFilter.Text.Replace("'", "''"))
                 Else
-                    _dataView.RowFilter = String.Format("{0} = {1}", dc.ColumnName, txtFilter.Text)
+                    _dataView.RowFilter = String.Format("[{0}] = {1}", dc.ColumnName, txtFilter.Text)
                 End If
             Else
                 _dataView.RowFilter = "true" 'if no valid criteria then show everything
