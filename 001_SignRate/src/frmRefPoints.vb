@@ -144,15 +144,15 @@ Public Class frmRefPoints
 
     Protected Sub GIS_CoordinatesChanged(ByVal e As GIS_EventArgs)
         Dim row As DataRow = Me.dataRefPoint.DataSet.Tables(1).Rows(0)
+        ' This clears every column error on road row 0. Each write below raises
+        ' RefPoint_RowChanged, which sets the road number, milepost and direction errors again.
+        row.ClearErrors()
         If e.X = 0 Then row("X") = DBNull.Value Else row("X") = e.X
         If e.Y = 0 Then row("Y") = DBNull.Value Else row("Y") = e.Y
         If e.Z = 0 Then row("Z") = DBNull.Value Else row("Z") = e.Z
         ' In VB, a string compared with Nothing is also equal when it is empty, so both "" and
         ' Nothing are stored as DBNull.
         If e.SpatialID = Nothing Then row("SpatialID") = DBNull.Value Else row("SpatialID") = e.SpatialID
-        ' This clears every column error on road row 0, including road number and direction
-        ' errors, until RefPoint_RowChanged runs again.
-        row.ClearErrors()
         row = Nothing
     End Sub
 
