@@ -232,7 +232,7 @@ Public Class DataGridMaintenanceActivity
                     row.Item("DeleteFlag") = 0
                     row.Item("UpdateFlag") = 0
                     row.Item("InsertFlag") = -1
-                    row.Item("Status") = 3
+                    row.Item("Status") = StatusType.History
 
                     ' Special code that takes care of the Parent ID
                     Select Case _maintenanceInventory.Maintenance.ParentInventoryTableName

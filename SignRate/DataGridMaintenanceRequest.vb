@@ -222,7 +222,7 @@ Public Class DataGridMaintenanceRequest
                 row("DeleteFlag") = 0
                 row("UpdateFlag") = 0
                 row("InsertFlag") = -1
-                row("Status") = 1
+                row("Status") = MaintenanceData.StatusType.Request
                 ' Links the new request to the first row of the parent table, so that table must
                 ' hold at least one row.
                 Select Case _maintenanceInventory.Maintenance.ParentInventoryTableName

@@ -5,7 +5,7 @@ Imports System.ServiceModel.Description
 Imports SignRateClassLib
 
 Public Class DownloadData
-	Private Delegate Sub DownloadMaintenanceChucksDelegate(ByVal id As Integer, ByVal userid As String, ByVal password As String, ByRef maintIDs As DataSet, ByVal minID As Integer, ByVal maxID As Integer, ByVal threadNum As Integer)
+	Private Delegate Sub DownloadMaintenanceChunksDelegate(ByVal id As Integer, ByVal userid As String, ByVal password As String, ByRef maintIDs As DataSet, ByVal minID As Integer, ByVal maxID As Integer, ByVal threadNum As Integer)
 
 	''' <summary>
 	''' Each member's value is used as the index into the DataSet returned by GetLookups, and its
@@ -114,11 +114,11 @@ Public Class DownloadData
 				dsMaint = service.GetMaintenance(id, userID, password, xml)
 				' Renamed so InsertIntoSQLTable selects from and inserts into the local
 				' Maintenance table.
-				dsMaint.Tables(0).TableName = MaintenanceTableIndex.Maintenance.ToString()
+				dsMaint.Tables(MaintenanceTableIndex.Maintenance).TableName = MaintenanceTableIndex.Maintenance.ToString()
 				' Every worker writes through the one shared SignRateSQLConnection, so inserts are
 				' serialized here while the web calls still run in parallel.
 				SyncLock SignRateData.SignRateSQLConnection
-					InsertIntoSQLTable(dsMaint.Tables(0))
+					InsertIntoSQLTable(dsMaint.Tables(MaintenanceTableIndex.Maintenance))
 				End SyncLock
 
 				Console.WriteLine(String.Format("** Inserted records {0} thru {1} at {2}", x, x + blockSize, Now.ToLongTimeString()))
@@ -252,8 +252,8 @@ Public Class DownloadData
 			' The local table is emptied only after the download returns, so a failed call leaves
 			' the old rows in place. The other Download methods follow the same order.
 			ClearSQLTable(SignPlateTableIndex.SignPlates.ToString())
-			dsSignPlates.Tables(0).TableName = SignPlateTableIndex.SignPlates.ToString
-			InsertIntoSQLTable(dsSignPlates.Tables(0))
+			dsSignPlates.Tables(SignPlateTableIndex.SignPlates).TableName = SignPlateTableIndex.SignPlates.ToString
+			InsertIntoSQLTable(dsSignPlates.Tables(SignPlateTableIndex.SignPlates))
 
 		Catch ex As System.ServiceModel.CommunicationException
 			MessageBox.Show("Error Communicating with Server")
@@ -276,8 +276,8 @@ Public Class DownloadData
 			Dim passwordEncrypted As String = SignRateSettings.EncryptString128Bit(password, "<ENCRYPTION_KEY>")
 			Dim dsSignPosts As DataSet = service.GetSignPosts(adminID, userIDEncrypted, passwordEncrypted, MaintDistFilter)
 			ClearSQLTable(SignPostTableIndex.SignPosts.ToString())
-			dsSignPosts.Tables(0).TableName = SignPostTableIndex.SignPosts.ToString
-			InsertIntoSQLTable(dsSignPosts.Tables(0))
+			dsSignPosts.Tables(SignPostTableIndex.SignPosts).TableName = SignPostTableIndex.SignPosts.ToString
+			InsertIntoSQLTable(dsSignPosts.Tables(SignPostTableIndex.SignPosts))
 
 
 		Catch ex As System.ServiceModel.CommunicationException
@@ -299,20 +299,20 @@ Public Class DownloadData
 		Try
 			Dim userIDEncrypted As String = SignRateSettings.EncryptString128Bit(userID, "<ENCRYPTION_KEY>")
 			Dim passwordEncrypted As String = SignRateSettings.EncryptString128Bit(password, "<ENCRYPTION_KEY>")
-			Dim dsReferencePont As DataSet = service.GetReferencePoints(adminID, userIDEncrypted, passwordEncrypted)
+			Dim dsReferencePoint As DataSet = service.GetReferencePoints(adminID, userIDEncrypted, passwordEncrypted)
 
 			ClearSQLTable(ReferencePointTableIndex.ReferencePointNode.ToString)
 			ClearSQLTable(ReferencePointTableIndex.RoadReferencePointNode.ToString)
 			ClearSQLTable(ReferencePointTableIndex.SignLocation.ToString)
 
-			dsReferencePont.Tables(0).TableName = ReferencePointTableIndex.ReferencePointNode.ToString
-			dsReferencePont.Tables(1).TableName = ReferencePointTableIndex.RoadReferencePointNode.ToString
-			dsReferencePont.Tables(2).TableName = ReferencePointTableIndex.SignLocation.ToString
+			dsReferencePoint.Tables(ReferencePointTableIndex.ReferencePointNode).TableName = ReferencePointTableIndex.ReferencePointNode.ToString
+			dsReferencePoint.Tables(ReferencePointTableIndex.RoadReferencePointNode).TableName = ReferencePointTableIndex.RoadReferencePointNode.ToString
+			dsReferencePoint.Tables(ReferencePointTableIndex.SignLocation).TableName = ReferencePointTableIndex.SignLocation.ToString
 
 			'insert tables into sql
-			InsertIntoSQLTable(dsReferencePont.Tables(0))
-			InsertIntoSQLTable(dsReferencePont.Tables(1))
-			InsertIntoSQLTable(dsReferencePont.Tables(2))
+			InsertIntoSQLTable(dsReferencePoint.Tables(ReferencePointTableIndex.ReferencePointNode))
+			InsertIntoSQLTable(dsReferencePoint.Tables(ReferencePointTableIndex.RoadReferencePointNode))
+			InsertIntoSQLTable(dsReferencePoint.Tables(ReferencePointTableIndex.SignLocation))
 
 		Catch ex As System.ServiceModel.CommunicationException
 			MessageBox.Show("Error Communicating with Server")
@@ -338,11 +338,11 @@ Public Class DownloadData
 
 			ClearSQLTable(RoadLogTableIndex.RoadMaster.ToString)
 			ClearSQLTable(RoadLogTableIndex.Roadlog.ToString)
-			dsRoadLog.Tables(0).TableName = RoadLogTableIndex.RoadMaster.ToString
-			dsRoadLog.Tables(1).TableName = RoadLogTableIndex.Roadlog.ToString
+			dsRoadLog.Tables(RoadLogTableIndex.RoadMaster).TableName = RoadLogTableIndex.RoadMaster.ToString
+			dsRoadLog.Tables(RoadLogTableIndex.Roadlog).TableName = RoadLogTableIndex.Roadlog.ToString
 
-			InsertIntoSQLTable(dsRoadLog.Tables(0))
-			InsertIntoSQLTable(dsRoadLog.Tables(1))
+			InsertIntoSQLTable(dsRoadLog.Tables(RoadLogTableIndex.RoadMaster))
+			InsertIntoSQLTable(dsRoadLog.Tables(RoadLogTableIndex.Roadlog))
 
 		Catch ex As System.ServiceModel.CommunicationException
 			MessageBox.Show("Error Communicating with Server")

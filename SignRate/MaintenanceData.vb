@@ -26,7 +26,7 @@ Public Class MaintenanceData
     ''' column, not the numeric activity ID.
     ''' </summary>
     Public Event InspectionDateChange(ByVal MaintenanceActivityNumber As String, ByVal NewInspectionDate As DateTime)
-    Public Event DateInstalledChange(ByVal MaintenanceActiviyNumber As String, ByVal NewDateInstalled As DateTime)
+    Public Event DateInstalledChange(ByVal MaintenanceActivityNumber As String, ByVal NewDateInstalled As DateTime)
     Public Enum InventoryType
         SignPosts
         SignPlates
@@ -370,8 +370,7 @@ Public Class MaintenanceData
             ' non-null on completed rows, or CDate and CInt throw.
             If _dataSet.GetChanges(DataRowState.Added) IsNot Nothing Then
                 For Each addedRow As DataRow In _dataSet.GetChanges(DataRowState.Added).Tables("Maintenance").Rows
-                    ' 3 is StatusType.History.
-                    If CInt(addedRow("Status")) = 3 Then
+                    If CInt(addedRow("Status")) = StatusType.History Then
                         For Each codeRow As DataRow In _dataSet.Tables("MaintenanceActivityNumberCode").Rows
                             If CInt(addedRow("MaintenanceActivityNumberID")) = CInt(codeRow("MaintenanceActivityNumberID")) Then
                                 ' Inspection takes precedence: a code with both flags set raises
@@ -388,7 +387,7 @@ Public Class MaintenanceData
             End If
             If _dataSet.GetChanges(DataRowState.Modified) IsNot Nothing Then
                 For Each modifiedRow As DataRow In _dataSet.GetChanges(DataRowState.Modified).Tables("Maintenance").Rows
-                    If CInt(modifiedRow("Status")) = 3 Then
+                    If CInt(modifiedRow("Status")) = StatusType.History Then
                         For Each codeRow As DataRow In _dataSet.Tables("MaintenanceActivityNumberCode").Rows
                             If CInt(modifiedRow("MaintenanceActivityNumberID")) = CInt(codeRow("MaintenanceActivityNumberID")) Then
                                 If codeRow("InspectionFlag") IsNot DBNull.Value AndAlso CBool(codeRow("InspectionFlag")) Then

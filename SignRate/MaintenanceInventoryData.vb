@@ -150,7 +150,7 @@ Public MustInherit Class MaintenanceInventoryData
                 If frmMCodeSelector.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     'Make a new maintenance record to be moved to maintenance history as the final step.
                     Dim objRow As DataRow = Me.DataSet.Tables("Maintenance").NewRow()
-                    objRow.Item("MaintenanceActivityNumberID") = frmMCodeSelector.SelectedMainenanceActivityNumberID
+                    objRow.Item("MaintenanceActivityNumberID") = frmMCodeSelector.SelectedMaintenanceActivityNumberID
                     ' The parent key is read here, before the inventory row is deleted further
                     ' down, so that row must still be at index 0 of the parent table.
                     objRow.Item(ChildInvFKColName) = Me.DataSet.Tables(Me.Maintenance.ParentInventoryTableName).Rows(0).Item(ParentInvPKColName)

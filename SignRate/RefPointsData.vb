@@ -77,15 +77,15 @@ Public Class RefPointsData
     Public Sub New(ByVal ReferencePointNodeID As Integer)
         Me.New(New DataSet, ReferencePointNodeID)
         Try
-            If Me.DataSet.Tables(0).Rows.Count = 0 Then
-                With Me.DataSet.Tables(0)
+            If Me.DataSet.Tables(TableIndex.ReferencePoint).Rows.Count = 0 Then
+                With Me.DataSet.Tables(TableIndex.ReferencePoint)
                     ' InitDataSet has already run in the chained constructor, so this blank row
                     ' receives a generated key. The feature key stays Nothing on this path.
                     .Rows.Add(.NewRow())
                 End With
             Else
                 ' For example, ID 42 gives "RP*42".
-                _featureKey = "RP*" + Me.DataSet.Tables(0).Rows(0).Item("ReferencePointNodeID").ToString
+                _featureKey = "RP*" + Me.DataSet.Tables(TableIndex.ReferencePoint).Rows(0).Item("ReferencePointNodeID").ToString
             End If
         Catch ex As Exception
             SignRateClassLib.SignRateData.LogException(New SignRateClassLib.MobilityException("Error occurred while adding a new row to the empty reference points datatable.", ex, "clsRefPointsData", String.Format("New(ReferencePointNodeID = {0})", ReferencePointNodeID)))
@@ -168,7 +168,7 @@ Public Class RefPointsData
             ' reference rows exist without a matching ReferencePointNode row.
             _daRoadRefPoint.Fill(DataSet, TableIndex.RoadReferencePoint.ToString)
             'Create the relationship between the ref point table and road reference points table
-            DataSet.Relations.Add("fkRefPtNodeRoad", DataSet.Tables(0).Columns("ReferencePointNodeID"), DataSet.Tables(1).Columns("ReferencePointNodeID"), True)
+            DataSet.Relations.Add("fkRefPtNodeRoad", DataSet.Tables(TableIndex.ReferencePoint).Columns("ReferencePointNodeID"), DataSet.Tables(TableIndex.RoadReferencePoint).Columns("ReferencePointNodeID"), True)
 
             With Me.DataSet.Tables(TableIndex.ReferencePoint).Columns("ReferencePointNodeID")
                 .AutoIncrement = True

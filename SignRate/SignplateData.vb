@@ -64,7 +64,7 @@ Public Class SignplateData
     ''' Raised when the maintenance data reports a new installed date. It passes this plate so
     ''' listeners know which record to update.
     ''' </summary>
-    Public Event SignPlateDateInstalledChange(ByVal SignPlate As SignplateData, ByVal MaintenanceActiviyNumber As String, ByVal NewDateInstalled As Date)
+    Public Event SignPlateDateInstalledChange(ByVal SignPlate As SignplateData, ByVal MaintenanceActivityNumber As String, ByVal NewDateInstalled As Date)
 #End Region
 
 #Region " Enumerations "
@@ -106,7 +106,7 @@ Public Class SignplateData
         Try
             ' Tables(0) is the signplate table because InitDataSet fills it before any lookup
             ' or maintenance table.
-            Dim dt As DataTable = Me.DataSet.Tables(0)
+            Dim dt As DataTable = Me.DataSet.Tables(TableIndex.Signplate)
             dt.Rows.Add(dt.NewRow)
             dt.Rows(0).Item("SignpostID") = _signpostID
 
@@ -394,7 +394,7 @@ Public Class SignplateData
             da.Fill(Me.DataSet, TableIndex.SheetingMaterial.ToString)
 
             'Populate Maintenance
-            Me.Maintenance.Fill(Me.DataSet, Me.DataSet.Tables(0).Columns("SignplateID"), ID)
+            Me.Maintenance.Fill(Me.DataSet, Me.DataSet.Tables(TableIndex.Signplate).Columns("SignplateID"), ID)
 
             'Set column info.
             With Me.DataSet.Tables("Signplates").Columns("SignplateID")
@@ -475,12 +475,12 @@ Public Class SignplateData
         Try
             'Save signplate data.  Make sure that the current record is care has ended on any data entry that
             'may be in progress.
-            If DataSet.Tables(0).Rows.Count > 0 Then Me.DataSet.Tables(0).Rows(0).EndEdit()
+            If DataSet.Tables(TableIndex.Signplate).Rows.Count > 0 Then Me.DataSet.Tables(TableIndex.Signplate).Rows(0).EndEdit()
 
             ' Only a Modified row is compared field by field. An Added row is inserted whole,
             ' and its Update flags are not written by the insert.
-            If DataSet.Tables(0).Rows.Count > 0 AndAlso DataSet.Tables(0).Rows(0).RowState = DataRowState.Modified Then
-                Dim row As DataRow = DataSet.Tables(0).Rows(0)
+            If DataSet.Tables(TableIndex.Signplate).Rows.Count > 0 AndAlso DataSet.Tables(TableIndex.Signplate).Rows(0).RowState = DataRowState.Modified Then
+                Dim row As DataRow = DataSet.Tables(TableIndex.Signplate).Rows(0)
                 SetColumnHasChanged(row, "SignColorTypeID", "UpdateSignColorTypeID", DataType.Int)
                 SetColumnHasChanged(row, "PlateMaterialTypeID", "UpdatePlateMaterialTypeID", DataType.Int)
                 SetColumnHasChanged(row, "SheetingMaterialTypeID", "UpdateSheetingMaterialTypeID", DataType.Int)
@@ -509,21 +509,21 @@ Public Class SignplateData
             End If
 
             'Do Adds then update.
-            daSignplate.Update(Me.DataSet.Tables(0).Select("", "", DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
+            daSignplate.Update(Me.DataSet.Tables(TableIndex.Signplate).Select("", "", DataViewRowState.Added Or DataViewRowState.ModifiedCurrent))
 
             Me.Maintenance.Save()
 
             'Do Deletes
-            daSignplate.Update(Me.DataSet.Tables(0))
+            daSignplate.Update(Me.DataSet.Tables(TableIndex.Signplate))
 
             'Mark data as saved
-            Me.DataSet.Tables(0).AcceptChanges()
+            Me.DataSet.Tables(TableIndex.Signplate).AcceptChanges()
 
             'set feature key
-            If Me.DataSet.Tables(0).Rows.Count > 0 Then
+            If Me.DataSet.Tables(TableIndex.Signplate).Rows.Count > 0 Then
                 ' For example, SignplateID 42 gives the key "SP*42". After a delete the table
                 ' is empty, so the key stays unchanged.
-                _featureKey = "SP*" & Me.DataSet.Tables(0).Rows(0).Item("SignplateID").ToString
+                _featureKey = "SP*" & Me.DataSet.Tables(TableIndex.Signplate).Rows(0).Item("SignplateID").ToString
             End If
 
         Catch ex As Exception
@@ -546,7 +546,7 @@ Public Class SignplateData
             MyBase.Clone()
 
             Dim Rows() As Object
-            With Me.DataSet.Tables(0)
+            With Me.DataSet.Tables(TableIndex.Signplate)
                 'Copy ItemArray from the cloned item
                 Rows = .Rows(0).ItemArray
 
@@ -588,8 +588,8 @@ Public Class SignplateData
     ''' <summary>
     ''' Updates the date installed in the signplate datatable.  Used for XMl file storage in the handheld.
     ''' </summary>
-    Public Sub DateInstalledChange(ByVal MaintenanceActiviyNumber As String, ByVal NewDateInstalled As Date)
-        RaiseEvent SignPlateDateInstalledChange(Me, MaintenanceActiviyNumber, NewDateInstalled)
+    Public Sub DateInstalledChange(ByVal MaintenanceActivityNumber As String, ByVal NewDateInstalled As Date)
+        RaiseEvent SignPlateDateInstalledChange(Me, MaintenanceActivityNumber, NewDateInstalled)
     End Sub
 
     ''' <summary>
@@ -617,14 +617,14 @@ Public Class SignplateData
                             ((rMainActNum.Item("RemoveFlag") IsNot System.DBNull.Value) AndAlso _
                             CType(rMainActNum.Item("RemoveFlag"), Boolean)) Then
 
-                        If (CType(rMaint.Item("Status"), Integer) = 3) Then
+                        If (CType(rMaint.Item("Status"), Integer) = MaintenanceData.StatusType.History) Then
                             'Sign has been selected to move from in the warehouse & ready for repair to inactive
                             'No user prompt required, move to inactive
                             MaintenanceMade = True
                             ' Exits only the inner loop; the outer loop stops on
                             ' MaintenanceMade below.
                             Exit For
-                        ElseIf (CType(rMaint.Item("Status"), Integer) = 1) Then
+                        ElseIf (CType(rMaint.Item("Status"), Integer) = MaintenanceData.StatusType.Request) Then
                             'Sign has been previously selected to be removed.
                             'If the user hasn't keyed in the date installed,
                             'prompt the collector to key in date installed before sending to history.
@@ -669,11 +669,11 @@ Public Class SignplateData
 
             ' Offers a new removal record only when none was handled above and the plate row
             ' is present.
-            If ((Not MaintenanceMade) And (SuitableCode) And (Me.DataSet.Tables(0).Rows.Count > 0)) Then
+            If ((Not MaintenanceMade) And (SuitableCode) And (Me.DataSet.Tables(TableIndex.Signplate).Rows.Count > 0)) Then
                 Dim frmLCodeSelector As New frmLocalActivityCodeSelector(frmLocalActivityCodeSelector.ActionType.Delete, Me)
                 If (frmLCodeSelector.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                     Dim rMaint As DataRow = Me.DataSet.Tables("Maintenance").NewRow
-                    rMaint.Item("MaintenanceActivityNumberID") = frmLCodeSelector.SelectedMainenanceActivityNumberID
+                    rMaint.Item("MaintenanceActivityNumberID") = frmLCodeSelector.SelectedMaintenanceActivityNumberID
                     ' Links the new maintenance row to the plate through the table named by
                     ' the maintenance data.
                     rMaint.Item("SignPlateID") = Me.DataSet.Tables(Maintenance.ParentInventoryTableName).Rows(0).Item("SignPlateID")
@@ -705,10 +705,10 @@ Public Class SignplateData
             End If
 
             'Delete the sign plate record from the inventory.
-            If Me.DataSet.Tables(0).Rows.Count > 0 Then
+            If Me.DataSet.Tables(TableIndex.Signplate).Rows.Count > 0 Then
                 ' Marks the row deleted so Save's full-table Update runs the soft-delete
                 ' command.
-                Me.DataSet.Tables(0).Rows(0).Delete()
+                Me.DataSet.Tables(TableIndex.Signplate).Rows(0).Delete()
                 Me.Save()
             End If
 

@@ -381,8 +381,8 @@ Public Class SignpostData
             'Add a dataset relation
             DataSet.Relations.Add( _
                     "fkSignpostSignplate", _
-                        DataSet.Tables(0).Columns("SignpostID"), _
-                        DataSet.Tables(3).Columns("SignpostID"), True)
+                        DataSet.Tables(TableIndex.Signpost).Columns("SignpostID"), _
+                        DataSet.Tables(TableIndex.Signplates).Columns("SignpostID"), True)
 
         Catch ex As Exception
             LogException(New MobilityException("Error occurred while initializing the signpost dataset.", ex, "clsSignpostData", String.Format("InitDataSet(ID = {0})", ID)))
@@ -411,7 +411,7 @@ Public Class SignpostData
     Public Sub AddNewSignPlateRow()
         Dim newRow As DataRow = DataSet.Tables(TableIndex.Signplates).NewRow()
         newRow.Item("SignplateID") = 0
-        newRow.Item("SignpostID") = DataSet.Tables(0).Rows(0).Item("SignpostID")
+        newRow.Item("SignpostID") = DataSet.Tables(TableIndex.Signpost).Rows(0).Item("SignpostID")
         newRow.Item("Legend") = " ---   Add new record   --- "
         DataSet.Tables(TableIndex.Signplates).Rows.Add(newRow)
     End Sub
@@ -764,11 +764,11 @@ Public Class SignpostData
             For Each maintenanceRow As DataRow In DataSet.Tables("Maintenance").Rows
                 For Each Row As DataRow In DataSet.Tables("MaintenanceActivityNumberCode").Rows
                     If maintenanceRow.Item("MaintenanceActivityNumberID") IsNot DBNull.Value AndAlso CInt(maintenanceRow.Item("MaintenanceActivityNumberID")) = CInt(Row.Item("MaintenanceActivityNumberID")) AndAlso Row.Item("RemoveFlag") IsNot DBNull.Value AndAlso CBool(Row.Item("RemoveFlag")) Then
-                        If CInt(maintenanceRow.Item("Status")) = 3 Then
+                        If CInt(maintenanceRow.Item("Status")) = MaintenanceData.StatusType.History Then
                             hasMaintenance = True
                             Me.daSignpost.DeleteCommand.Parameters("@DateRemoved").Value = maintenanceRow.Item("MaintenanceDate")
                             Exit For
-                        ElseIf CInt(maintenanceRow.Item("Status")) = 1 Then
+                        ElseIf CInt(maintenanceRow.Item("Status")) = MaintenanceData.StatusType.Request Then
                             ' If the user answers No, the search continues with the remaining
                             ' maintenance rows.
                             If MessageBox.Show("The maintenance activity number, " & Row.Item("LocalActivityCode").ToString & ", is a suitable maintenance activity number for delete actions on this inventory." & vbCrLf & "Would you like to move this record from maintenance requests to maintenance history?", "Maintenance record suitable for delete action found", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -794,21 +794,21 @@ Public Class SignpostData
 
             ' A new maintenance record is offered only when at least one activity code allows
             ' removal.
-            Dim MANregionRowRemove As Boolean = False
+            Dim SuitableCode As Boolean = False
             For Each Row As DataRow In DataSet.Tables("MaintenanceActivityNumberCode").Rows
                 If Row.Item("RemoveFlag") IsNot DBNull.Value AndAlso CBool(Row.Item("RemoveFlag")) Then
-                    MANregionRowRemove = True
+                    SuitableCode = True
                 End If
             Next
 
-            If Not hasMaintenance And MANregionRowRemove Then
+            If Not hasMaintenance And SuitableCode Then
                 'Add a MAN and request data
                 Dim lca As New frmLocalActivityCodeSelector(frmLocalActivityCodeSelector.ActionType.Delete, Me)
                 If lca.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' The new maintenance row is tied to this signpost through SignPostID.
                     Dim row As DataRow = DataSet.Tables("Maintenance").NewRow
-                    row.Item("MaintenanceActivityNumberID") = lca.SelectedMainenanceActivityNumberID
-                    row.Item("SignPostID") = DataSet.Tables(0).Rows(0).Item("SignPostID")
+                    row.Item("MaintenanceActivityNumberID") = lca.SelectedMaintenanceActivityNumberID
+                    row.Item("SignPostID") = DataSet.Tables(TableIndex.Signpost).Rows(0).Item("SignPostID")
                     DataSet.Tables("Maintenance").Rows.Add(row)
                     Dim mrth As New frmMaintRequestToHistory(Me, row)
                     If mrth.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -943,7 +943,7 @@ Public Class SignpostData
     ''' part way leaves the earlier deletes in place.
     ''' </summary>
     Public Sub DeleteClone()
-        Dim SignPostID As Integer = CInt(DataSet.Tables(0).Rows(0)("SignPostID"))
+        Dim SignPostID As Integer = CInt(DataSet.Tables(TableIndex.Signpost).Rows(0)("SignPostID"))
         RefreshConnection()
         Dim command As New SqlCeCommand()
         command.Connection = SignRateSQLConnection

@@ -95,7 +95,7 @@ Public Class frmDownload
         ' All three inputs must be filled before validation starts. An empty field only shows a
         ' message.
         If cboCounty.SelectedIndex <> -1 AndAlso txtPassword.Text.Length > 0 AndAlso txtUserName.Text.Length > 0 Then
-            Dim workerDelgate As DownloadDataNoFilter = AddressOf Me.ValidateUser
+            Dim workerDelegate As DownloadDataNoFilter = AddressOf Me.ValidateUser
             Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
             Dim arg As Object = Nothing
             ' The stage is set before BeginDownload so the caption reads as validation.
@@ -103,7 +103,7 @@ Public Class frmDownload
             BeginDownload()
             ' The credentials and county are read from the controls again at each stage rather
             ' than being stored once.
-            Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
+            Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
         Else
             MessageBox.Show("A county, user name, and password are required before data can be downloaded from Mobility.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
@@ -309,12 +309,12 @@ Public Class frmDownload
                     End If
 
                 Case Stage.GetLookup
-                    Dim workerDelgate As DownloadDataNoFilter = AddressOf Me.GetRoadlog
+                    Dim workerDelegate As DownloadDataNoFilter = AddressOf Me.GetRoadlog
                     Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
                     Dim arg As Object = Nothing
                     currentStage = Stage.GetRoadlog
                     BeginDownload()
-                    Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
+                    Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
                 Case Stage.GetMaintenance
                     Me.pnlFinished.Dock = DockStyle.Fill
                     Me.pnlFinished.Visible = True
@@ -333,21 +333,21 @@ Public Class frmDownload
                         MaintDistFilter += "</MaintDists>"
                     End If
 
-                    Dim workerDelgate As DownloadPostsDelegate = AddressOf Me.GetSignPosts
+                    Dim workerDelegate As DownloadPostsDelegate = AddressOf Me.GetSignPosts
                     Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
                     Dim arg As Object = Nothing
                     currentStage = Stage.GetSignPost
                     BeginDownload()
-                    Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, MaintDistFilter, completedCallback, arg)
+                    Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, MaintDistFilter, completedCallback, arg)
                 Case Stage.GetRoadlog
-                    Dim workerDelgate As DownloadDataNoFilter = AddressOf Me.GetReferencePoints
+                    Dim workerDelegate As DownloadDataNoFilter = AddressOf Me.GetReferencePoints
                     Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
                     Dim arg As Object = Nothing
                     currentStage = Stage.GetReferencePoints
                     BeginDownload()
-                    Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
+                    Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
                 Case Stage.GetSignPlate
-                    Dim workerDelgate As DownloadMaintenanceDelegate = AddressOf Me.GetMaintenance
+                    Dim workerDelegate As DownloadMaintenanceDelegate = AddressOf Me.GetMaintenance
                     Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
                     Dim arg As Object = Nothing
                     currentStage = Stage.GetMaintenance
@@ -360,7 +360,7 @@ Public Class frmDownload
                         BeginDate = dtpBegin.Value
                         endDate = dtpEnd.Value
                     End If
-                    Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, BeginDate, endDate, completedCallback, arg)
+                    Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, BeginDate, endDate, completedCallback, arg)
 
                 Case Stage.GetSignPost
 
@@ -387,12 +387,12 @@ Public Class frmDownload
                     End If
 
 
-                    Dim workerDelgate As DownloadPlatesDelegate = AddressOf Me.GetSignPlates
+                    Dim workerDelegate As DownloadPlatesDelegate = AddressOf Me.GetSignPlates
                     Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
                     Dim arg As Object = Nothing
                     currentStage = Stage.GetSignPlate
                     BeginDownload()
-                    Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, PlateTypeFilter, PlateColorFilter, completedCallback, arg)
+                    Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, PlateTypeFilter, PlateColorFilter, completedCallback, arg)
                 Case Else
                     Me.pnlFinished.Dock = DockStyle.Fill
                     Me.pnlFinished.Visible = True
@@ -449,14 +449,14 @@ Public Class frmDownload
     End Sub
 
     Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click
-        Dim workerDelgate As DownloadDataNoFilter = AddressOf Me.GetLookups
+        Dim workerDelegate As DownloadDataNoFilter = AddressOf Me.GetLookups
         Dim completedCallback As New AsyncCallback(AddressOf Me.EndDownload)
         Dim arg As Object = Nothing
         ' Starts the chain after the user leaves the filter panel. The filter selections are read
         ' later, in EndDownload, just before the post and plate stages.
         currentStage = Stage.GetLookup
         BeginDownload()
-        Dim result As IAsyncResult = workerDelgate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
+        Dim result As IAsyncResult = workerDelegate.BeginInvoke(CType(cboCounty.SelectedItem, County).admin_id, txtUserName.Text, txtPassword.Text, completedCallback, arg)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

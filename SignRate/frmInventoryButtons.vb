@@ -138,14 +138,14 @@ Public MustInherit Class frmInventoryButtons
                     ' Edits still pending in the bound row are not yet in the table, so GetChanges
                     ' would miss them without this EndEdit.
                     data.DataSet.Tables(0).Rows(0).EndEdit()       'end edit if was currently editing
-                    Dim dtModified As DataTable = CType(data.DataSet.Tables(0).GetChanges(DataRowState.Modified), DataTable)
+                    Dim dtModified As DataTable = data.DataSet.Tables(0).GetChanges(DataRowState.Modified)
                     If dtModified IsNot Nothing Then
                         ' A row stays Modified even when an edit is typed back to its old value,
                         ' for example "A" changed to "B" and then back to "A". Comparing values
                         ' per column reports no change in that case, so the user is not prompted
                         ' for nothing.
                         Dim dtOriginal As New DataTable
-                        dtOriginal = CType(data.DataSet.Tables(0).Clone, DataTable)
+                        dtOriginal = data.DataSet.Tables(0).Clone
                         For Each dr As DataRow In dtModified.Rows
                             dtOriginal.ImportRow(dr)
                             ' ImportRow keeps both the original and current versions of the row,

@@ -62,17 +62,17 @@ Public MustInherit Class frmInventoryMilePost
             Else
                 roadnum = 0
             End If
-            Dim milepat As Single
+            Dim milepost As Single
             If IsNumeric(txtMilePost.Text) Then
-                milepat = CSng(txtMilePost.Text)
+                milepost = CSng(txtMilePost.Text)
             Else
-                milepat = 0
+                milepost = 0
             End If
             ' Non-numeric road text becomes 0 and skips the lookup. Non-numeric milepost text also
             ' becomes 0, yet still passes >= 0, so the lookup runs at milepost 0.
-            If (roadnum > 0 And milepat >= 0) Then
-                txtRoadName.Text = SignRateClassLib.SignRateData.GetRoadname(roadnum, milepat)
-                txtLocation.Text = SignRateClassLib.SignRateData.GetLocation(roadnum, milepat)
+            If (roadnum > 0 And milepost >= 0) Then
+                txtRoadName.Text = SignRateClassLib.SignRateData.GetRoadname(roadnum, milepost)
+                txtLocation.Text = SignRateClassLib.SignRateData.GetLocation(roadnum, milepost)
             Else
                 txtRoadName.Text = "ROADNAME UNAVAILABLE"
                 txtLocation.Text = "LOCATION UNAVAILABLE"

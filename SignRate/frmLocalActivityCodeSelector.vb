@@ -27,7 +27,7 @@ Public Class frmLocalActivityCodeSelector
         _actionType = Type
     End Sub
 
-    Public ReadOnly Property SelectedMainenanceActivityNumberID() As Integer
+    Public ReadOnly Property SelectedMaintenanceActivityNumberID() As Integer
         Get
             Return _id
         End Get

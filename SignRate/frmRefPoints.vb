@@ -63,13 +63,13 @@ Public Class frmRefPoints
         Me.data = dataRefPoint
         ' No road rows means a new reference point. Tables(0) must already hold the node row,
         ' since its ID is copied into the new child row.
-        If dataRefPoint.DataSet.Tables(1).Rows.Count <= 0 Then
+        If dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows.Count <= 0 Then
             ' The user is creating a reference point, so add a new row
             Dim dr As DataRow
-            dr = dataRefPoint.DataSet.Tables(1).NewRow
-            dr("ReferencePointNodeID") = dataRefPoint.DataSet.Tables(0).Rows(0).Item("ReferencePointNodeID")
+            dr = dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).NewRow
+            dr("ReferencePointNodeID") = dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.ReferencePoint).Rows(0).Item("ReferencePointNodeID")
             dr("RoadNumber") = RoadNumber
-            dataRefPoint.DataSet.Tables(1).Rows.Add(dr)
+            dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows.Add(dr)
         End If
 
         InitInterface()
@@ -80,8 +80,8 @@ Public Class frmRefPoints
 #Region "  Protected Methods  "
     Private Sub InitRefPointBinding()
         Try
-            Dim dt As DataTable = dataRefPoint.DataSet.Tables(0)
-            Dim dtChild As DataTable = dataRefPoint.DataSet.Tables(1)
+            Dim dt As DataTable = dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.ReferencePoint)
+            Dim dtChild As DataTable = dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint)
             BindingUtility.AddBinding(txtNodeName, _
                                       "Text", _
                                       dt, _
@@ -143,7 +143,7 @@ Public Class frmRefPoints
     End Sub
 
     Protected Sub GIS_CoordinatesChanged(ByVal e As GIS_EventArgs)
-        Dim row As DataRow = Me.dataRefPoint.DataSet.Tables(1).Rows(0)
+        Dim row As DataRow = Me.dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows(0)
         ' This clears every column error on road row 0. Each write below raises
         ' RefPoint_RowChanged, which sets the road number, milepost and direction errors again.
         row.ClearErrors()
@@ -163,7 +163,7 @@ Public Class frmRefPoints
         With Me.dataRefPoint.DataSet
             Dim dgTableStyle As New DataGridTableStyle
             ' The style is matched to the grid by the road table's name.
-            dgTableStyle.MappingName = .Tables(1).TableName
+            dgTableStyle.MappingName = .Tables(RefPointsData.TableIndex.RoadReferencePoint).TableName
 
             Dim dgTextColumn As DataGridTextBoxColumn
             dgTextColumn = New DataGridTextBoxColumn
@@ -216,8 +216,8 @@ Public Class frmRefPoints
             Try
                 dgRefPoint.TableStyles.Add(dgTableStyle)
                 ' These handlers are removed again in frmRefPoints_Disposed.
-                AddHandler dataRefPoint.DataSet.Tables(1).RowChanged, AddressOf RefPoint_RowChanged
-                AddHandler dataRefPoint.DataSet.Tables(1).RowDeleted, AddressOf RefPoint_RowChanged
+                AddHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowChanged, AddressOf RefPoint_RowChanged
+                AddHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowDeleted, AddressOf RefPoint_RowChanged
 
             Catch ex As Exception
                 SignRateData.LogException(New MobilityException("Error adding datagrid table style to datagrid.", ex, "frmRefPoints", "ApplyRefPointNodeGridStyle"))
@@ -261,9 +261,9 @@ Public Class frmRefPoints
                 If Not _valid Then
                     valid = False
                     ' Image 0 marks a tab as invalid, and -1 removes the mark.
-                    tcRefPoints.TabPages(0).ImageIndex = 0
+                    tcRefPoints.TabPages(CInt(Tabs.Description)).ImageIndex = ImageIndex.WarningSign
                 Else
-                    tcRefPoints.TabPages(0).ImageIndex = -1
+                    tcRefPoints.TabPages(CInt(Tabs.Description)).ImageIndex = ImageIndex.NoImage
                 End If
 
             End If
@@ -272,9 +272,9 @@ Public Class frmRefPoints
                 Dim gis As IGIS_OneMilepost = tpGIS.Controls(1)
                 If gis.HasErrors Then
                     valid = False
-                    tcRefPoints.TabPages(1).ImageIndex = 0
+                    tcRefPoints.TabPages(CInt(Tabs.GIS)).ImageIndex = ImageIndex.WarningSign
                 Else
-                    tcRefPoints.TabPages(1).ImageIndex = -1
+                    tcRefPoints.TabPages(CInt(Tabs.GIS)).ImageIndex = ImageIndex.NoImage
                 End If
 
             End If
@@ -306,7 +306,7 @@ Public Class frmRefPoints
             If (e.Action And (DataRowAction.Change Or DataRowAction.Add)) <> 0 Then
                 ' This removes the "You must have a road entry." error that IsValidTabControl puts
                 ' on the node row.
-                dataRefPoint.DataSet.Tables(0).Rows(0).ClearErrors()
+                dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.ReferencePoint).Rows(0).ClearErrors()
                 'RoadNumber
                 If row(1) Is DBNull.Value Then
                     row.SetColumnError("RoadNumber", "Must specify a valid road number")
@@ -315,7 +315,7 @@ Public Class frmRefPoints
                 Else
                     'Compare with other road numbers in the table
                     Dim roadRow As DataRow
-                    For Each roadRow In dataRefPoint.DataSet.Tables(1).Rows
+                    For Each roadRow In dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows
                         If Not roadRow Is row Then
                             ' With Option Compare Text this comparison ignores case.
                             If roadRow(1).ToString = row(1).ToString Then
@@ -349,11 +349,11 @@ Public Class frmRefPoints
                 If Not (row(5) Is DBNull.Value) Then
                     ' Writing row(5) raises RowChanged again. The handlers are detached around the
                     ' write so the handler does not re-enter itself.
-                    RemoveHandler dataRefPoint.DataSet.Tables(1).RowChanged, AddressOf RefPoint_RowChanged
-                    RemoveHandler dataRefPoint.DataSet.Tables(1).RowDeleted, AddressOf RefPoint_RowChanged
+                    RemoveHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowChanged, AddressOf RefPoint_RowChanged
+                    RemoveHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowDeleted, AddressOf RefPoint_RowChanged
                     row(5) = row(5).ToString.ToUpper
-                    AddHandler dataRefPoint.DataSet.Tables(1).RowChanged, AddressOf RefPoint_RowChanged
-                    AddHandler dataRefPoint.DataSet.Tables(1).RowDeleted, AddressOf RefPoint_RowChanged
+                    AddHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowChanged, AddressOf RefPoint_RowChanged
+                    AddHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowDeleted, AddressOf RefPoint_RowChanged
                     ' A null direction is allowed, and it neither sets nor clears an error.
                     If IsCardinalDirection(row(5).ToString) Then
                         row.SetColumnError("DirectionAhead", "")
@@ -364,11 +364,11 @@ Public Class frmRefPoints
 
                 'DirBack
                 If Not (row(6) Is DBNull.Value) Then
-                    RemoveHandler dataRefPoint.DataSet.Tables(1).RowChanged, AddressOf RefPoint_RowChanged
-                    RemoveHandler dataRefPoint.DataSet.Tables(1).RowDeleted, AddressOf RefPoint_RowChanged
+                    RemoveHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowChanged, AddressOf RefPoint_RowChanged
+                    RemoveHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowDeleted, AddressOf RefPoint_RowChanged
                     row(6) = row(6).ToString.ToUpper
-                    AddHandler dataRefPoint.DataSet.Tables(1).RowChanged, AddressOf RefPoint_RowChanged
-                    AddHandler dataRefPoint.DataSet.Tables(1).RowDeleted, AddressOf RefPoint_RowChanged
+                    AddHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowChanged, AddressOf RefPoint_RowChanged
+                    AddHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowDeleted, AddressOf RefPoint_RowChanged
                     If IsCardinalDirection(row(6).ToString) Then
                         row.SetColumnError("DirectionBack", "")
                     Else
@@ -406,8 +406,8 @@ Public Class frmRefPoints
         ' roads 12 and 40 both list "N", only "00012" is shown there.
         visRefPoint.clearCompass()
         Try
-            If dsRefPoint.Tables(1).Rows.Count > 0 Then
-                For Each dr In dsRefPoint.Tables(1).Rows
+            If dsRefPoint.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows.Count > 0 Then
+                For Each dr In dsRefPoint.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows
                     If dr.RowState <> DataRowState.Deleted Then
                         ' This uses the same five-digit format as the grid's Road Number column.
                         strRoadNumber = Format(dr.Item(1), "00000")
@@ -461,8 +461,8 @@ Public Class frmRefPoints
     End Sub
 
     Private Sub frmRefPoints_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        RemoveHandler dataRefPoint.DataSet.Tables(1).RowChanged, AddressOf RefPoint_RowChanged
-        RemoveHandler dataRefPoint.DataSet.Tables(1).RowDeleted, AddressOf RefPoint_RowChanged
+        RemoveHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowChanged, AddressOf RefPoint_RowChanged
+        RemoveHandler dataRefPoint.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).RowDeleted, AddressOf RefPoint_RowChanged
     End Sub
 
     Private Function IsCardinalDirection(ByVal newDirection As String) As Boolean
@@ -477,7 +477,7 @@ Public Class frmRefPoints
 
     Private Sub frmRefPoints_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The constructor makes sure Tables(1) has at least one row.
-        Dim row As DataRow = Me.data.DataSet.Tables(1).Rows(0)
+        Dim row As DataRow = Me.data.DataSet.Tables(RefPointsData.TableIndex.RoadReferencePoint).Rows(0)
         ' The constructor adds the new road row before ApplyRefPointNodeGridStyle attaches
         ' RefPoint_RowChanged, so no event fired for it. The Add validation is raised here by hand
         ' so that row shows its errors from the start.

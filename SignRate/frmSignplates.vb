@@ -46,10 +46,10 @@ Public Class frmSignplates
                     Dim frmCode As New frmLocalActivityCodeSelector(frmLocalActivityCodeSelector.ActionType.Insert, _signplate)
                     If frmCode.ShowDialog = DialogResult.OK Then
                         Dim dr1 As DataRow = _signplate.DataSet.Tables("Maintenance").NewRow()
-                        dr1("MaintenanceActivityNumberID") = frmCode.SelectedMainenanceActivityNumberID
+                        dr1("MaintenanceActivityNumberID") = frmCode.SelectedMaintenanceActivityNumberID
                         ' Table 0 holds the single plate row, so row 0 supplies the key for the
                         ' new maintenance row.
-                        dr1("SignPlateID") = _signplate.DataSet.Tables(0).Rows(0)("SignPlateID")
+                        dr1("SignPlateID") = _signplate.DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0)("SignPlateID")
                         _signplate.DataSet.Tables("Maintenance").Rows.Add(dr1)
                         Dim frmM As New frmMaintRequestToHistory(_signplate, dr1)
                         ' If the history dialog is cancelled, the row is taken out again.
@@ -57,7 +57,7 @@ Public Class frmSignplates
                         If frmM.ShowDialog <> Windows.Forms.DialogResult.OK Then
                             _signplate.DataSet.Tables("Maintenance").Rows.Remove(dr1)
                         Else
-                            _signplate.DataSet.Tables(0).Rows(0)("DateInstalled") = frmM.DataRow("MaintenanceDate")
+                            _signplate.DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0)("DateInstalled") = frmM.DataRow("MaintenanceDate")
                         End If
                     End If
                     Exit For
@@ -105,19 +105,16 @@ Public Class frmSignplates
 
     Private Sub InitLookupBindings()
         Try
-            Dim tds As SignplateData = CType(Me._signplate, SignplateData)
-
-
             ' do the center panel combos
-            mcCboSignplateTypeId.BindLookup("SignCode", "Legend", "SignPlateTypeID", tds.DataSet.Tables(1))
+            mcCboSignplateTypeId.BindLookup("SignCode", "Legend", "SignPlateTypeID", _signplate.DataSet.Tables(SignplateData.TableIndex.SignPlateType))
 
-            mcboSignColorTypeID.BindLookup("SignColorTypeCode", "Description", "SignColorTypeID", tds.DataSet.Tables(2))
+            mcboSignColorTypeID.BindLookup("SignColorTypeCode", "Description", "SignColorTypeID", _signplate.DataSet.Tables(SignplateData.TableIndex.SignColor))
 
-            BindingUtility.BindLookup(cboPlateMaterialTypeID, "Description", "PlateMaterialTypeID", tds.DataSet.Tables(4))
+            BindingUtility.BindLookup(cboPlateMaterialTypeID, "Description", "PlateMaterialTypeID", _signplate.DataSet.Tables(SignplateData.TableIndex.PlateMaterial))
 
-            BindingUtility.BindLookup(cboSheetingMaterialTypeID, "Description", "SheetingMaterialTypeID", tds.DataSet.Tables(5))
+            BindingUtility.BindLookup(cboSheetingMaterialTypeID, "Description", "SheetingMaterialTypeID", _signplate.DataSet.Tables(SignplateData.TableIndex.SheetingMaterial))
 
-            uCboSignSizeTypeID.InitList(New DataView(tds.DataSet.Tables(3)), "SignSizeTypeCode")
+            uCboSignSizeTypeID.InitList(New DataView(_signplate.DataSet.Tables(SignplateData.TableIndex.SignSize)), "SignSizeTypeCode")
 
         Catch e As Exception
             SignRateData.LogException(New MobilityException("Error initializing lookup bindings for signplates interface.", e, "frmSignplates", "InitLookupBindings()"))
@@ -127,9 +124,7 @@ Public Class frmSignplates
 
     Private Sub InitSignplateBindings()
         Try
-            Dim tds As SignplateData = CType(Me._signplate, SignplateData)
-
-            Dim tb As DataTable = tds.DataSet.Tables(0)
+            Dim tb As DataTable = _signplate.DataSet.Tables(SignplateData.TableIndex.Signplate)
 
             ' do the center panel combos
             BindingUtility.AddBinding(mcCboSignplateTypeId, "SelectedValue", tb, "SignplateTypeId", Nothing, Nothing)
@@ -196,8 +191,7 @@ Public Class frmSignplates
             SetControlValid(mdpDateInstalled, True, "")
         End If
 
-        ' -1 is Tabs.All, so controls on every tab are checked.
-        If Not IsValidTabControl(-1) Then Valid = False
+        If Not IsValidTabControl(Tabs.All) Then Valid = False
 
         ' This keeps the result for OnClosing and SaveInventory, which read it after the base save
         ' has run.
@@ -246,13 +240,13 @@ Public Class frmSignplates
         ' binding-driven index changes from overwriting stored values with type defaults.
         If Not Me.mcCboSignplateTypeId.Enabled Then Exit Sub
         Try
-            Dim tb As DataTable = _signplate.DataSet.Tables(0)
+            Dim tb As DataTable = _signplate.DataSet.Tables(SignplateData.TableIndex.Signplate)
             If Me.mcCboSignplateTypeId.SelectedIndex > -1 Then
                 With CType(Me.mcCboSignplateTypeId.SelectedItem, DataRowView).Row
                     ' This looks up the default size code for the type's SignSizeTypeID. For
                     ' example, ID 7 gives the filter "SignSizeTypeID='7'", and a null ID matches
                     ' rows whose ID is null. Only rows as originally loaded are searched.
-                    Dim view As New DataView(_signplate.DataSet.Tables(3), _
+                    Dim view As New DataView(_signplate.DataSet.Tables(SignplateData.TableIndex.SignSize), _
                     CStr(IIf(.Item("SignSizeTypeID") Is DBNull.Value, "SignSizeTypeID is null", _
                         "SignSizeTypeID='" & .Item("SignSizeTypeID").ToString & "'")), Nothing, DataViewRowState.OriginalRows)
                     tb.Rows(0).Item("SignplateTypeId") = CInt(.Item("SignplateTypeId"))

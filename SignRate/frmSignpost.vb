@@ -69,10 +69,10 @@ Public Class frmSignpost
             'if the ID is 0, then initialize the roadnumber
             If ID = 0 Then
                 'ID is 0 so we have one row in the table
-                If _signpost.DataSet.Tables(0).Rows.Count > 0 Then
+                If _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows.Count > 0 Then
                     ' The ID 0 path only applies to a new record. Its single row gets the road
                     ' number passed in.
-                    Me._signpost.DataSet.Tables(0).Rows(0).Item("RoadNumber") = roadNumber
+                    Me._signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("RoadNumber") = roadNumber
                     blnNewSign = True
 
                     'add an install row by default if there is an install activity number
@@ -86,12 +86,12 @@ Public Class frmSignpost
                             If selector.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                 'add a row to maintenance
                                 Dim newRow As DataRow = _signpost.DataSet.Tables("Maintenance").NewRow
-                                newRow.Item("MaintenanceActivityNumberID") = selector.SelectedMainenanceActivityNumberID
-                                newRow.Item("SignPostID") = _signpost.DataSet.Tables(0).Rows(0).Item("SignpostID")
+                                newRow.Item("MaintenanceActivityNumberID") = selector.SelectedMaintenanceActivityNumberID
+                                newRow.Item("SignPostID") = _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignpostID")
                                 newRow.Item("DeleteFlag") = 0
                                 newRow.Item("UpdateFlag") = 0
                                 newRow.Item("InsertFlag") = -1
-                                newRow.Item("Status") = 3
+                                newRow.Item("Status") = MaintenanceData.StatusType.History
                                 _signpost.DataSet.Tables("Maintenance").Rows.Add(newRow)
 
                                 'open a window for this row w/ the frmMaintenanceHistory
@@ -104,7 +104,7 @@ Public Class frmSignpost
                                     _signpost.DataSet.Tables("Maintenance").Rows.Remove(newRow)
                                 Else
                                     'update date installed
-                                    _signpost.DataSet.Tables(0).Rows(0).Item("DateInstalled") = mHistoryForm.DataRow("MaintenanceDate")
+                                    _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("DateInstalled") = mHistoryForm.DataRow("MaintenanceDate")
                                 End If
                                 mHistoryForm = Nothing
                             End If
@@ -211,7 +211,7 @@ Public Class frmSignpost
 
 
         blnNoSignplate = False
-        For Each dr As DataRow In _signpost.DataSet.Tables(3).Rows
+        For Each dr As DataRow In _signpost.DataSet.Tables(SignpostData.TableIndex.Signplates).Rows
             'look for the empty row
             If CInt(dr.Item("SignplateID")) = 0 Then
                 blnNoSignplate = True
@@ -222,9 +222,9 @@ Public Class frmSignpost
         If blnNoSignplate = True Then
             ' Row count minus one leaves out the blank placeholder plate row (SignplateID 0). For
             ' example, 4 rows with one placeholder gives ReDim(2), so slots 0 to 2 hold 3 plates.
-            ReDim _signplatemaintenance(_signpost.DataSet.Tables(3).Rows.Count - 2)
+            ReDim _signplatemaintenance(_signpost.DataSet.Tables(SignpostData.TableIndex.Signplates).Rows.Count - 2)
         Else
-            ReDim _signplatemaintenance(_signpost.DataSet.Tables(3).Rows.Count - 1)
+            ReDim _signplatemaintenance(_signpost.DataSet.Tables(SignpostData.TableIndex.Signplates).Rows.Count - 1)
         End If
 
         idx = 0
@@ -233,17 +233,17 @@ Public Class frmSignpost
 
         ' idx counts every row, placeholder included, so array slot k lines up with list item k +
         ' 1 only while the placeholder row comes after all real plates.
-        For Each dr As DataRow In _signpost.DataSet.Tables(3).Rows
+        For Each dr As DataRow In _signpost.DataSet.Tables(SignpostData.TableIndex.Signplates).Rows
             'init the array
             If CInt(dr.Item("SignplateID")) <> 0 Then
                 _signplatemaintenance(idx) = New SignplateData(CInt(_signpost.DataSet.Tables("SignPosts").Rows(0).Item("SignPostID")), CInt(dr.Item("SignPlateID")))
 
                 'get the sign plate type legend to apply to the category UI
-                dvPlatelist = New DataView(_signplatemaintenance(idx).DataSet.Tables(1))
+                dvPlatelist = New DataView(_signplatemaintenance(idx).DataSet.Tables(SignplateData.TableIndex.SignPlateType))
                 dvPlatelist.Sort = "SignPlateTypeID"
                 ' DataView.Find searches on the Sort column, so Sort must be set first. It returns
                 ' -1 when the plate's type is not in the lookup table.
-                intListIndex = dvPlatelist.Find(_signplatemaintenance(idx).DataSet.Tables(0).Rows(0).Item("SignPlateTypeID"))
+                intListIndex = dvPlatelist.Find(_signplatemaintenance(idx).DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0).Item("SignPlateTypeID"))
 
                 If intListIndex <> -1 Then
                     strPlateCaption = dvPlatelist(intListIndex).Item("Legend").ToString()
@@ -271,13 +271,10 @@ Public Class frmSignpost
 
     Private Sub InitLookupBindings()
         Try
-            Dim ds As DataSet
-            ds = _signpost.DataSet
             ' Tables 1 and 2 are the post type and treatment type lookups. Table 0 is the post row
             ' and table 3 its plates.
-            SignRateClassLib.BindingUtility.BindLookup(cboSignPostTypeID, "Description", "SignpostTypeID", ds.Tables(1))
-            SignRateClassLib.BindingUtility.BindLookup(cboSignPostTreatmentTypeID, "Description", "SignPostTreatmentTypeID", ds.Tables(2))
-            ds = Nothing
+            SignRateClassLib.BindingUtility.BindLookup(cboSignPostTypeID, "Description", "SignpostTypeID", _signpost.DataSet.Tables(SignpostData.TableIndex.SignPostType))
+            SignRateClassLib.BindingUtility.BindLookup(cboSignPostTreatmentTypeID, "Description", "SignPostTreatmentTypeID", _signpost.DataSet.Tables(SignpostData.TableIndex.SignPostTreatmentType))
         Catch se As Exception
             SignRateClassLib.SignRateData.LogException(New SignRateClassLib.MobilityException("Error initializing lookup bindings for signpost interface.", se, "frmSignposts", "InitLookupBindings()"))
             Throw se
@@ -290,11 +287,8 @@ Public Class frmSignpost
     ''' </summary>
     Private Sub InitSignpostBindings()
         Try
-            Dim sign As SignpostData
-            sign = _signpost
-
             Dim dt As DataTable
-            dt = sign.DataSet.Tables(0)
+            dt = _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost)
 
             'general
             SignRateClassLib.BindingUtility.AddBinding(txtMilePost, "Text", dt, "Milepost", AddressOf SignRateClassLib.BindingUtility.FormatMilepost, AddressOf SignRateClassLib.BindingUtility.ParseTextNull)
@@ -359,7 +353,6 @@ Public Class frmSignpost
             End If
 
             ctl.SetBinding(x, y, z, sID)
-            sign = Nothing
         Catch se As Exception
             SignRateClassLib.SignRateData.LogException(New SignRateClassLib.MobilityException("Error initializing data bindings for signposts.", se, "frmSignposts", "InitApproachBindings()"))
             Throw se
@@ -382,7 +375,7 @@ Public Class frmSignpost
         title = CStr(IIf(IsReadOnly, "<view>", "<edit>"))
 
         ' The style applies only if its MappingName matches the bound table's name.
-        dgStyle.MappingName = _signpost.DataSet.Tables(3).TableName
+        dgStyle.MappingName = _signpost.DataSet.Tables(SignpostData.TableIndex.Signplates).TableName
 
         colUnbound = New SignRateControlLib.DataGridUnboundColumn(title, Color.Blue, False)
         colUnbound.MappingName = "SignplateID"
@@ -485,7 +478,7 @@ Public Class frmSignpost
         End If
 
         'if a tab control is invalid then
-        If Not IsValidTabControl(-1) Then
+        If Not IsValidTabControl(Tabs.All) Then
             blnValid = False
         End If
 
@@ -507,9 +500,9 @@ Public Class frmSignpost
                     blnValid = False
                     ' ImageIndex 0 shows the first image in ilsFormImages as the error flag. -1
                     ' clears it.
-                    tabCtlSignpost.TabPages(CInt(Tabs.Description)).ImageIndex = 0
+                    tabCtlSignpost.TabPages(CInt(Tabs.Description)).ImageIndex = ImageIndex.WarningSign
                 Else
-                    tabCtlSignpost.TabPages(CInt(Tabs.Description)).ImageIndex = -1
+                    tabCtlSignpost.TabPages(CInt(Tabs.Description)).ImageIndex = ImageIndex.NoImage
                 End If
             End If
 
@@ -524,12 +517,12 @@ Public Class frmSignpost
 
                 If Not tblValid Or _signpost.DataSet.Tables("Maintenance").HasErrors Then
                     blnValid = False
-                    tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = 0
+                    tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = ImageIndex.WarningSign
                 ElseIf dgMActivity.DataTable.HasErrors Or dgMActivity.HasMoreErrors Or dgMRequest.DataTable.HasErrors Or dgMRequest.HasMoreErrors Then
                     blnValid = False
-                    tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = 0
+                    tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = ImageIndex.WarningSign
                 Else
-                    tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = -1
+                    tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = ImageIndex.NoImage
                 End If
             End If
 
@@ -539,9 +532,9 @@ Public Class frmSignpost
 
                 If ctl.HasErrors Then
                     blnValid = False
-                    tabCtlSignpost.TabPages(CInt(Tabs.GIS)).ImageIndex = 0
+                    tabCtlSignpost.TabPages(CInt(Tabs.GIS)).ImageIndex = ImageIndex.WarningSign
                 Else
-                    tabCtlSignpost.TabPages(CInt(Tabs.GIS)).ImageIndex = -1
+                    tabCtlSignpost.TabPages(CInt(Tabs.GIS)).ImageIndex = ImageIndex.NoImage
                 End If
             End If
         Catch ex As Exception
@@ -549,7 +542,7 @@ Public Class frmSignpost
             blnValid = False
             ' Any exception during the check flags the Maintenance tab, whichever tab was asked
             ' for.
-            tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = 0
+            tabCtlSignpost.TabPages(CInt(Tabs.Maintenance)).ImageIndex = ImageIndex.WarningSign
         End Try
 
         ' Invalidate redraws the tab headers so flag changes show at once.
@@ -588,16 +581,16 @@ Public Class frmSignpost
 
             'get signpost ID to determine if its an insert or not and for add'l sign plate processing
             Dim intSignpostID As Integer
-            intSignpostID = CInt(_signpost.DataSet.Tables(0).Rows(0).Item("SignpostID"))
+            intSignpostID = CInt(_signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignpostID"))
 
             'if SignpostID is 0 or the dataset row state is Added then save the data first else dont.
-            If intSignpostID = 0 OrElse _signpost.DataSet.Tables(0).Rows(0).RowState = DataRowState.Added Then
+            If intSignpostID = 0 OrElse _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).RowState = DataRowState.Added Then
                 If IsValid() Then
                     'save.
                     If Not isReadOnly Then
                         _signpost.Save()
                     End If
-                    intSignpostID = CInt(_signpost.DataSet.Tables(0).Rows(0).Item("SignpostID"))
+                    intSignpostID = CInt(_signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignpostID"))
                 Else
                     MessageBox.Show("A valid signpost is necessary before adding a signplate", "Signpost", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
@@ -647,7 +640,7 @@ Public Class frmSignpost
             Dim intID As Integer
             ' The old ID is read before Clone because CloneSignPlates needs both the source and
             ' the new post ID.
-            intID = CInt(_signpost.DataSet.Tables(0).Rows(0).Item("SignpostID"))
+            intID = CInt(_signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignpostID"))
 
             '.  Clone the current record so its new sign post id is stored in the data set
             data.Clone()
@@ -660,7 +653,7 @@ Public Class frmSignpost
             '.  Using the sign post id from the step above, have _signpost clone the sign plate data and set all dates to null
             Dim intNewID As Integer
             ' After SaveInventory the row holds the new post's ID.
-            intNewID = CInt(_signpost.DataSet.Tables(0).Rows(0).Item("SignpostID"))
+            intNewID = CInt(_signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignpostID"))
             _signpost.CloneSignPlates(intID, intNewID)
 
             '.  Reload the sign plates using the new sign post ID
@@ -680,8 +673,8 @@ Public Class frmSignpost
                     If selector.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         'add a row to maintenance
                         Dim newRow As DataRow = _signpost.DataSet.Tables("Maintenance").NewRow
-                        newRow.Item("MaintenanceActivityNumberID") = selector.SelectedMainenanceActivityNumberID
-                        newRow.Item("SignPostID") = _signpost.DataSet.Tables(0).Rows(0).Item("SignpostID")
+                        newRow.Item("MaintenanceActivityNumberID") = selector.SelectedMaintenanceActivityNumberID
+                        newRow.Item("SignPostID") = _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignpostID")
                         _signpost.DataSet.Tables("Maintenance").Rows.Add(newRow)
 
                         'open a window for this row w/ the frmMaintenanceHistory
@@ -691,7 +684,7 @@ Public Class frmSignpost
                             _signpost.DataSet.Tables("Maintenance").Rows.Remove(newRow)
                         Else
                             'update date installed
-                            _signpost.DataSet.Tables(0).Rows(0).Item("DateInstalled") = mHistoryForm.DataRow("MaintenanceDate")
+                            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("DateInstalled") = mHistoryForm.DataRow("MaintenanceDate")
                         End If
                         mHistoryForm = Nothing
                     End If
@@ -781,7 +774,7 @@ Public Class frmSignpost
 
         ' A copy is used so the added DoClone column never reaches the plate table bound to
         ' dgSignplates.
-        Dim dt As DataTable = _signpost.DataSet.Tables(3).Copy
+        Dim dt As DataTable = _signpost.DataSet.Tables(SignpostData.TableIndex.Signplates).Copy
 
         dt.Columns.Add("DoClone", GetType(Boolean))
 
@@ -794,7 +787,7 @@ Public Class frmSignpost
 
             'loop through each and add a maintenance record based upon the original and affected record
             For Each sp As SignplateData In _signplatemaintenance
-                Dim SignplateRow As DataRow = sp.DataSet.Tables(0).Rows(0)
+                Dim SignplateRow As DataRow = sp.DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0)
 
                 For Each drc As DataRowView In dv
                     ' Plates are matched by SignPlateID. Each cloned row is saved right away
@@ -809,7 +802,7 @@ Public Class frmSignpost
                         cloneRow.Item("MaintenanceBy") = dr.Item("MaintenanceBy")
                         cloneRow.Item("WorkOrder") = dr.Item("WorkOrder")
                         cloneRow.Item("ActivityComment") = dr.Item("ActivityComment")
-                        cloneRow.Item("Status") = 3
+                        cloneRow.Item("Status") = MaintenanceData.StatusType.History
                         cloneRow.Item("SignPlateID") = SignplateRow.Item("SignPlateID")
                         sp.DataSet.Tables("Maintenance").Rows.Add(cloneRow)
                         sp.Maintenance.Save()
@@ -827,8 +820,8 @@ Public Class frmSignpost
                 cloneRow.Item("MaintenanceBy") = dr.Item("MaintenanceBy")
                 cloneRow.Item("WorkOrder") = dr.Item("WorkOrder")
                 cloneRow.Item("ActivityComment") = dr.Item("ActivityComment")
-                cloneRow.Item("Status") = 3
-                cloneRow.Item("SignPostID") = _signpost.DataSet.Tables(0).Rows(0).Item("SignPostID")
+                cloneRow.Item("Status") = MaintenanceData.StatusType.History
+                cloneRow.Item("SignPostID") = _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignPostID")
                 _signpost.DataSet.Tables("Maintenance").Rows.Add(cloneRow)
                 _signpost.Maintenance.Save()
             End If
@@ -843,7 +836,7 @@ Public Class frmSignpost
     Private Sub InspectionDateChanged(ByVal MaintenanceActivityNumber As String, ByVal NewInspectionDate As Date)
         ' No prompt appears when the new date equals the stored one. A DBNull stored date always
         ' prompts.
-        If _signpost.DataSet.Tables(0).Rows(0).Item("LastInspection") IsNot DBNull.Value AndAlso NewInspectionDate = CDate(_signpost.DataSet.Tables(0).Rows(0).Item("LastInspection")) Then
+        If _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("LastInspection") IsNot DBNull.Value AndAlso NewInspectionDate = CDate(_signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("LastInspection")) Then
             Exit Sub
         End If
 
@@ -854,16 +847,16 @@ Public Class frmSignpost
         If dr = Windows.Forms.DialogResult.Yes Then
             ' BeginEdit/EndEdit commit the change as one edit, so the bound date picker shows the
             ' new value.
-            _signpost.DataSet.Tables(0).Rows(0).BeginEdit()
-            _signpost.DataSet.Tables(0).Rows(0).Item("LastInspection") = NewInspectionDate.ToShortDateString
-            _signpost.DataSet.Tables(0).Rows(0).EndEdit()
+            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).BeginEdit()
+            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("LastInspection") = NewInspectionDate.ToShortDateString
+            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).EndEdit()
         End If
     End Sub
 
     Private Sub DateInstalledChange(ByVal maintenanceActivityNumber As String, ByVal NewDateInstalled As Date)
         ' No prompt appears when the new date equals the stored date installed. A DBNull value
         ' always prompts.
-        If _signpost.DataSet.Tables(0).Rows(0).Item("DateInstalled") IsNot DBNull.Value AndAlso NewDateInstalled = CDate(_signpost.DataSet.Tables(0).Rows(0).Item("DateInstalled")) Then
+        If _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("DateInstalled") IsNot DBNull.Value AndAlso NewDateInstalled = CDate(_signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("DateInstalled")) Then
             Exit Sub
         End If
 
@@ -872,9 +865,9 @@ Public Class frmSignpost
         dr = MessageBox.Show(String.Format("{0} indicates a date INSTALLED of {1}." & ControlChars.CrLf & "Should it be saved as this record's INSTALLATION date?", maintenanceActivityNumber, NewDateInstalled.ToShortDateString), "Date Installed Change Request", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If dr = Windows.Forms.DialogResult.Yes Then
-            _signpost.DataSet.Tables(0).Rows(0).BeginEdit()
-            _signpost.DataSet.Tables(0).Rows(0).Item("DateInstalled") = NewDateInstalled
-            _signpost.DataSet.Tables(0).Rows(0).EndEdit()
+            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).BeginEdit()
+            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("DateInstalled") = NewDateInstalled
+            _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).EndEdit()
         End If
     End Sub
 
@@ -888,7 +881,7 @@ Public Class frmSignpost
         ' last one wins.
         For j As Integer = 0 To _signplatemaintenance.Length - 1
             If _signplatemaintenance(j) IsNot Nothing Then
-                If CInt(_signplatemaintenance(j).DataSet.Tables(0).Rows(0).Item("SignplateID")) = CInt(SignPlate.DataSet.Tables(0).Rows(0).Item("SignplateID")) Then
+                If CInt(_signplatemaintenance(j).DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0).Item("SignplateID")) = CInt(SignPlate.DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0).Item("SignplateID")) Then
                     sidx = j
                 End If
             End If
@@ -899,7 +892,7 @@ Public Class frmSignpost
             Exit Sub
         End If
 
-        If _signplatemaintenance(sidx).DataSet.Tables(0).Rows(0).Item("DateInstalled") IsNot DBNull.Value AndAlso NewDateInstalled = CDate(_signplatemaintenance(sidx).DataSet.Tables(0).Rows(0).Item("DateInstalled")) Then
+        If _signplatemaintenance(sidx).DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0).Item("DateInstalled") IsNot DBNull.Value AndAlso NewDateInstalled = CDate(_signplatemaintenance(sidx).DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0).Item("DateInstalled")) Then
             Exit Sub
         End If
 
@@ -908,7 +901,7 @@ Public Class frmSignpost
         dr = MessageBox.Show(String.Format("{0} indicates a date INSTALLED of {1}." & ControlChars.CrLf & "Should it be saved as this record's INSTALLATION date?", maintenanceActivityNumber, NewDateInstalled.ToShortDateString), "Date Installed Change Request", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If dr = Windows.Forms.DialogResult.Yes Then
-            _signplatemaintenance(sidx).DataSet.Tables(0).Rows(0).Item("DateInstalled") = NewDateInstalled
+            _signplatemaintenance(sidx).DataSet.Tables(SignplateData.TableIndex.Signplate).Rows(0).Item("DateInstalled") = NewDateInstalled
         End If
     End Sub
 
@@ -936,8 +929,8 @@ Public Class frmSignpost
                 If selector.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     'add a row to maintenance
                     Dim newRow As DataRow = _signpost.DataSet.Tables("Maintenance").NewRow
-                    newRow.Item("MaintenanceActivityNumberID") = selector.SelectedMainenanceActivityNumberID
-                    newRow.Item("SignPostID") = _signpost.DataSet.Tables(0).Rows(0).Item("SignPostID")
+                    newRow.Item("MaintenanceActivityNumberID") = selector.SelectedMaintenanceActivityNumberID
+                    newRow.Item("SignPostID") = _signpost.DataSet.Tables(SignpostData.TableIndex.Signpost).Rows(0).Item("SignPostID")
                     _signpost.DataSet.Tables("Maintenance").Rows.Add(newRow)
 
                     'open a window for this row w/ the frmMaintenanceHistory
