@@ -27,14 +27,14 @@ Public Class UploadData
     Public Shared Function ValidateUser(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
         Dim endPoint As New EndpointAddress("http://sync-server.example/wcf/signrate_service.svc")
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
-        Dim bln As Boolean = False
+        Dim valid As Boolean = False
 
 
         Try
         Dim userIDEncrypted As String, passwordEncrypted As String
             userIDEncrypted = SignRateSettings.EncryptString128Bit(userID, "ENCRYPTION_KEY_PLACEHOLDER")
             passwordEncrypted = SignRateSettings.EncryptString128Bit(password, "ENCRYPTION_KEY_PLACEHOLDER")
-            bln = sr.ValidateUser(adminID, userIDEncrypted, passwordEncrypted)
+            valid = sr.ValidateUser(adminID, userIDEncrypted, passwordEncrypted)
         Catch ex As Exception
             ' A missing inner exception formats as empty text after "Inner Exception:".
             MessageBox.Show(String.Format("Error Message: {0}" & vbCrLf & vbCrLf & "Inner Exception:{1}", ex.Message, ex.InnerException), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -43,7 +43,7 @@ Public Class UploadData
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return valid
     End Function
 
 #Region "Maintenance"
@@ -54,7 +54,7 @@ Public Class UploadData
     ''' it returns True, but a run key is still written if none was stored.
     ''' </summary>
     Private Shared Function UploadMaintenanceInserts(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
         Try
 
@@ -209,7 +209,7 @@ Public Class UploadData
                             ' One failed row makes the whole method return False. The remaining
                             ' rows and chunks are still sent and marked, but UploadMaintenance
                             ' then skips the update and delete phases.
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -252,22 +252,22 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             ' Runs on success and failure alike and closes the client created for this call. A client
             ' faulted by a failed call can only be aborted; Close would throw over the handled error.
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
 
     End Function
 
@@ -277,7 +277,7 @@ Public Class UploadData
     ''' </summary>
     Private Shared Function UploadMaintenanceUpdates(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
 
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
         Try
             '-Get the upload key for this run
@@ -404,7 +404,7 @@ Public Class UploadData
                         Else
                             ' A failed row makes the method return False, so UploadMaintenance
                             ' skips the delete phase, but later chunks here are still sent.
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -426,20 +426,20 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>
@@ -448,7 +448,7 @@ Public Class UploadData
     ''' </summary>
     Private Shared Function UploadMaintenanceDeletes(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
 
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
         Try
             '-Get the upload key for this run
@@ -560,7 +560,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("MaintenanceID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -591,20 +591,20 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>
@@ -617,17 +617,17 @@ Public Class UploadData
     Public Shared Function UploadMaintenance(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
         ' Runs inserts, then updates, then deletes, and stops at the first False. A phase after a
         ' failed one is never attempted in this call, so its rows stay pending for the next run.
-        Dim bln As Boolean = False
+        Dim success As Boolean = False
         
         If UploadMaintenanceInserts(adminID, userID, password) Then
             If UploadMaintenanceUpdates(adminID, userID, password) Then
                 If UploadMaintenanceDeletes(adminID, userID, password) Then
-                    bln = True
+                    success = True
                 End If
             End If
         End If
 
-        Return bln
+        Return success
     End Function
 
 #End Region
@@ -639,7 +639,7 @@ Public Class UploadData
     ''' any row is reported with an error.
     ''' </summary>
     Private Shared Function UploadPlateInserts(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
 
         Try
@@ -767,7 +767,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("SignPlateID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -802,27 +802,27 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>
     ''' Same flow for plates with updateFlag=1, writing syncUpdateFinished and syncUpdateError.
     ''' </summary>
     Private Shared Function UploadPlateUpdates(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
 
         Try
@@ -960,7 +960,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("SignPlateID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -982,27 +982,27 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>
     ''' Same flow for plates with deleteFlag=1, writing syncDeleteFinished and syncDeleteError.
     ''' </summary>
     Private Shared Function UploadPlateDeletes(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
 
         Try
@@ -1126,7 +1126,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("SignPlateID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -1156,20 +1156,20 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
 
@@ -1181,19 +1181,19 @@ Public Class UploadData
     ''' <param name="password">The Password for the User ID that is submitting the upload.</param>
     ''' <returns>Boolean 'True' if successful, 'False' if not.</returns>
     Public Shared Function UploadSignPlates(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = False
+        Dim success As Boolean = False
         
         ' Inserts, then updates, then deletes, stopping at the first False so later phases stay
         ' pending.
         If UploadPlateInserts(adminID, userID, password) Then
             If UploadPlateUpdates(adminID, userID, password) Then
                 If UploadPlateDeletes(adminID, userID, password) Then
-                    bln = True
+                    success = True
                 End If
             End If
         End If
 
-        Return bln
+        Return success
     End Function
 #End Region
 
@@ -1203,7 +1203,7 @@ Public Class UploadData
     ''' the outcome in syncInsertFinished and syncInsertError.
     ''' </summary>
     Private Shared Function UploadPostInserts(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
 
         Try
@@ -1327,7 +1327,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("SignPostID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -1358,27 +1358,27 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>
     ''' Same flow for posts with updateFlag=1, writing syncUpdateFinished and syncUpdateError.
     ''' </summary>
     Private Shared Function UploadPostUpdates(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
 
         Try
@@ -1516,7 +1516,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("SignPostID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -1536,27 +1536,27 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>
     ''' Same flow for posts with deleteFlag=1, writing syncDeleteFinished and syncDeleteError.
     ''' </summary>
     Private Shared Function UploadPostDeletes(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
 
         Try
@@ -1678,7 +1678,7 @@ Public Class UploadData
                         If recordProcessedWithoutErrors = False Then
                             dtProcessed.Rows.Find(row("SignPostID"))("syncFinished") = True
                         Else
-                            bln = False
+                            success = False
                         End If
                     Next
                 End If
@@ -1708,20 +1708,20 @@ Public Class UploadData
 
         Catch ex As ServiceModel.CommunicationException
             MessageBox.Show("Error Communicating with Server")
-            bln = False
+            success = False
 
         Catch ex1 As TimeoutException
             MessageBox.Show("Timeout occurred connecting to Server")
-            bln = False
+            success = False
 
         Catch ex2 As Exception
             MessageBox.Show("Error")
-            bln = False
+            success = False
         Finally
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
 
@@ -1733,19 +1733,19 @@ Public Class UploadData
     ''' <param name="password">The Password for the User ID that is submitting the upload.</param>
     ''' <returns>Boolean 'True' if successful, 'False' if not.</returns>
     Public Shared Function UploadSignPosts(ByVal adminID As Int32, ByVal userID As String, ByVal password As String) As Boolean
-        Dim bln As Boolean = False
+        Dim success As Boolean = False
         
         ' Inserts, then updates, then deletes, stopping at the first False.
         If UploadPostInserts(adminID, userID, password) Then
             If UploadPostUpdates(adminID, userID, password) Then
                 If UploadPostDeletes(adminID, userID, password) Then
-                    bln = True
+                    success = True
                 End If
             End If
         End If
 
 
-        Return bln
+        Return success
     End Function
 #End Region
 
@@ -1761,7 +1761,7 @@ Public Class UploadData
         ' when the call succeeds and the returned array is empty. Any exception leaves the result
         ' False.
         Dim sr As New SignRateServiceClient("BasicHttpBinding_ISignRateService")
-        Dim bln As Boolean = False
+        Dim success As Boolean = False
 
         Try
             '-Get the upload key for this run
@@ -1785,10 +1785,10 @@ Public Class UploadData
             Next
 
             ' Set only after the call returned, so exceptions keep the initial False.
-            bln = True
+            success = True
             If sMsg.Length > 0 Then
                 MessageBox.Show(sMsg, "Error")
-                bln = False
+                success = False
             End If
 
 
@@ -1805,7 +1805,7 @@ Public Class UploadData
             If sr.State = ServiceModel.CommunicationState.Faulted Then sr.Abort() Else sr.Close()
         End Try
 
-        Return bln
+        Return success
     End Function
 
 
@@ -1881,7 +1881,7 @@ Public Class UploadData
     ''' returns False. The result says nothing about whether the server import has run.
     ''' </summary>
     Public Shared Function UploadFinished() As Boolean
-        Dim bln As Boolean = True
+        Dim success As Boolean = True
 
         Dim sqlCmdSignPosts As New SqlCeCommand("select * from signposts where (InsertFlag=1 and coalesce(syncInsertFinished,0) <> 1) or (UpdateFlag=1 and coalesce(syncUpdateFinished,0) <>1) or (DeleteFlag=1 and coalesce(syncDeleteFinished,0) <>1) ", SignRateData.SignRateSQLConnection)
         Dim sqlCmdSignPlates As New SqlCeCommand("select * from signplates where (InsertFlag=1 and coalesce(syncInsertFinished,0) <> 1) or (UpdateFlag=1 and coalesce(syncUpdateFinished,0) <>1) or (DeleteFlag=1 and coalesce(syncDeleteFinished,0) <>1) ", SignRateData.SignRateSQLConnection)
@@ -1903,13 +1903,13 @@ Public Class UploadData
             da.Fill(oDTMaintenance)
 
             If oDTSignPosts.Rows.Count > 0 OrElse oDTSignPlates.Rows.Count > 0 OrElse oDTMaintenance.Rows.Count > 0 Then
-                bln = False
+                success = False
             End If
         Catch ex As Exception
-            bln = False
+            success = False
         End Try
 
-        Return bln
+        Return success
     End Function
 
     ''' <summary>

@@ -478,7 +478,7 @@ Public Class frmSignpost
         End If
 
         'if a tab control is invalid then
-        If Not IsValidTabControl(Tabs.All) Then
+        If Not IsValidTabControl(CInt(Tabs.All)) Then
             blnValid = False
         End If
 
@@ -493,7 +493,7 @@ Public Class frmSignpost
 
         Try
             'general
-            If index = -1 Or index = CInt(Tabs.Description) Then
+            If index = CInt(Tabs.All) Or index = CInt(Tabs.Description) Then
                 ' And, not AndAlso, makes both SetControlValid calls run, so the label and the
                 ' combo are marked together.
                 If Not (SetControlValid(lblSideOfRoad, (sCboSideOfRoad.Text.Length > 0)) And SetControlValid(sCboSideOfRoad, (sCboSideOfRoad.Text.Length > 0))) Then
@@ -507,7 +507,7 @@ Public Class frmSignpost
             End If
 
             'maint
-            If index = -1 Or index = CInt(Tabs.Maintenance) Then
+            If index = CInt(Tabs.All) Or index = CInt(Tabs.Maintenance) Then
                 Dim tblValid As Boolean = True
 
 
@@ -526,7 +526,7 @@ Public Class frmSignpost
                 End If
             End If
 
-            If index = -1 Or index = CInt(Tabs.GIS) Then
+            If index = CInt(Tabs.All) Or index = CInt(Tabs.GIS) Then
                 Dim ctl As SignRateControlLib.IGIS_OneMilepost
                 ctl = DirectCast(tpGIS.Controls(1), SignRateControlLib.IGIS_OneMilepost)
 
