@@ -56,14 +56,14 @@ Public MustInherit Class InventoryData
     Public Overridable Sub Clone() _
     Implements IInventory.Clone
         Try
-            Dim AIObjects As Object()
+            Dim oValues As Object()
             With DataSet.Tables(0)
                 ' Values are copied out first because Clear discards the row.
-                AIObjects = .Rows(0).ItemArray
+                oValues = .Rows(0).ItemArray
                 .Clear()
                 ' The added row is in the Added state, so the next Save stores it as a new item.
                 .Rows.Add(.NewRow)
-                .Rows(0).ItemArray = AIObjects
+                .Rows(0).ItemArray = oValues
 
                 ' Each column is checked because not every item kind's table has location or
                 ' install-date columns.
