@@ -96,21 +96,16 @@ Public Class SignRateData
 
     Public Shared ReadOnly Property ConnectionString() As String
         Get
-            Dim tempConnectString As String
-            tempConnectString = String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=admin;Password=;", DataSource)
-            Return tempConnectString
+            Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=admin;Password=;", DataSource)
         End Get
     End Property
 
     Public Shared ReadOnly Property SQLConnectionString() As String
         Get
             Dim appFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-            Dim tempConnectString As String
             ' The database file sits under the user's roaming application data folder, in
             ' SignRate\SignRate.sdf.
-            tempConnectString = String.Format("Data Source={0}\SignRate\SignRate.sdf;Persist Security Info=False;", appFolder)
-
-            Return tempConnectString
+            Return String.Format("Data Source={0}\SignRate\SignRate.sdf;Persist Security Info=False;", appFolder)
         End Get
     End Property
 
@@ -261,9 +256,7 @@ Public Class SignRateData
             singleRoadSQL.Parameters("@roadnumber").Value = roadNumber
             myDataAdapter.Fill(_singleRoad)
 
-            Dim ReferencePointNodeRowEnum As IEnumerator = _singleRoad.Tables(0).Rows.GetEnumerator
-            While ReferencePointNodeRowEnum.MoveNext
-                Dim ReferencePointNodeRow As DataRow = CType(ReferencePointNodeRowEnum.Current, DataRow)
+            For Each ReferencePointNodeRow As DataRow In _singleRoad.Tables(0).Rows
                 ' LegCount is how many loaded rows share this node, which is how many roads meet
                 ' there. A node on roads 5 and 12 gets LegCount = 2. A node on this road alone
                 ' gets 1.
@@ -271,7 +264,7 @@ Public Class SignRateData
                                  Where DataRow.Field(Of Integer)("ReferencePointNodeID") = CInt(ReferencePointNodeRow("ReferencePointNodeID")) _
                                  Select DataRow("ReferencePointNodeID")
                 ReferencePointNodeRow("LegCount") = ReferencePointNodeLegs.Count
-            End While
+            Next
             myDataAdapter.Dispose()
             singleRoadSQL.Dispose()
         Catch ex As Exception
@@ -325,7 +318,7 @@ Public Class SignRateData
     ''' </summary>
     Public Shared Function GetLocation(ByVal roadNumber As Integer, ByVal milepost As Single) As String
 
-        Dim MileArray As Single
+        Dim MileOffset As Single
         Dim LocationString As String
         Dim RoadNameRows() As DataRow
         Dim Sort As String
@@ -336,8 +329,8 @@ Public Class SignRateData
         Dim RoadLoc As String = ""
         Dim Location As String
         Dim suffix As String = ""
-        Dim aheadback As String = Nothing
-        Dim aheadbackvariable As String = Nothing
+        Dim directionAhead As String = Nothing
+        Dim directionBack As String = Nothing
         Dim NodeID As Integer = 0
         Dim MpLegCount As Integer
 
@@ -350,16 +343,16 @@ Public Class SignRateData
                 RoadLoc = RoadNameRows(looparrayIndex).ItemArray(6).ToString
                 MpLegCount = RoadNameRows(looparrayIndex).ItemArray(8)
                 ' Using <= means a later row in Priority order wins a tie. dist starts at 1000, so
-                ' if nothing matches, NodeID stays 0 and MileArray stays 0.
+                ' if nothing matches, NodeID stays 0 and MileOffset stays 0.
                 If (Math.Abs(mp - milepost) <= dist) And _
                     (RoadLoc <> "" Or MpLegCount > 1) Then
                     dist = Math.Abs(mp - milepost)
                     ' The sign picks the wording. Positive means the position is past the node, so
                     ' DirectionAhead is used. Negative means before it, so DirectionBack is used.
-                    MileArray = milepost - mp
+                    MileOffset = milepost - mp
                     NodeID = CType(RoadNameRows(looparrayIndex).ItemArray(7), Integer)
-                    aheadback = RoadNameRows(looparrayIndex).ItemArray(3).ToString
-                    aheadbackvariable = RoadNameRows(looparrayIndex).ItemArray(4).ToString
+                    directionAhead = RoadNameRows(looparrayIndex).ItemArray(3).ToString
+                    directionBack = RoadNameRows(looparrayIndex).ItemArray(4).ToString
                 End If
             Next
 
@@ -375,12 +368,12 @@ Public Class SignRateData
                     LocationString = ((FormatNumber(dist, 3)).ToString & " mi. ")
             End Select
 
-            Select Case MileArray
+            Select Case MileOffset
                 Case 0
                     LocationString += "at "
 
                 Case Is > 0
-                    Select Case aheadback
+                    Select Case directionAhead
                         Case "N"
                             LocationString += "North of "
                         Case "NE"
@@ -401,7 +394,7 @@ Public Class SignRateData
                             LocationString += "after "
                     End Select
                 Case Else
-                    Select Case aheadbackvariable
+                    Select Case directionBack
                         Case "N"
                             LocationString += "North of "
                         Case "NE"
