@@ -568,8 +568,8 @@ Public Class FeatureSelector
 
         Default Public ReadOnly Property GetRoadList(ByVal sortOrder As FeatureData.enumSort, Optional ByVal WhereSQL As String = "") As DataSet
             Get
-                Dim enumSort1 As String
-                Dim enumSort2 As String
+                Dim selectClause As String
+                Dim orderByClause As String
 
                 Try
                     Dim selectCommand As New SqlServerCe.SqlCeCommand
@@ -580,26 +580,26 @@ Public Class FeatureSelector
                             ' The road number is zero-padded to five digits, for example 42
                             ' becomes "00042", so that text in the RoadName column sorts like the
                             ' number. A null name shows as "unknown".
-                            enumSort1 = "SELECT DISTINCT RM.RoadNumber,case when RN.RoadName is null then 'unknown' else RN.RoadName end + ' - ' + replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) AS RoadName"
-                            enumSort2 = "ORDER BY RoadName"
+                            selectClause = "SELECT DISTINCT RM.RoadNumber,case when RN.RoadName is null then 'unknown' else RN.RoadName end + ' - ' + replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) AS RoadName"
+                            orderByClause = "ORDER BY RoadName"
 
                         Case enumSort.byRoadNameDescending
-                            enumSort1 = "SELECT DISTINCT RM.RoadNumber,case when RN.RoadName is null then 'unknown' else RN.RoadName end + ' - ' + replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) AS RoadName"
-                            enumSort2 = "ORDER BY RoadName Desc"
+                            selectClause = "SELECT DISTINCT RM.RoadNumber,case when RN.RoadName is null then 'unknown' else RN.RoadName end + ' - ' + replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) AS RoadName"
+                            orderByClause = "ORDER BY RoadName Desc"
 
                         Case enumSort.byRoadNumberAscending
-                            enumSort1 = "SELECT DISTINCT RM.RoadNumber,replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) + ' - ' + case when RN.RoadName is null then 'unknown' else RN.RoadName end as RoadName"
-                            enumSort2 = "ORDER BY RoadNumber"
+                            selectClause = "SELECT DISTINCT RM.RoadNumber,replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) + ' - ' + case when RN.RoadName is null then 'unknown' else RN.RoadName end as RoadName"
+                            orderByClause = "ORDER BY RoadNumber"
 
                         Case enumSort.byRoadNumberDescending
-                            enumSort1 = "SELECT DISTINCT RM.RoadNumber,replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) + ' - ' + case when RN.RoadName is null then 'unknown' else RN.RoadName end as RoadName"
-                            enumSort2 = "ORDER BY RoadNumber Desc"
+                            selectClause = "SELECT DISTINCT RM.RoadNumber,replicate('0',5-Len(cast(RM.RoadNumber as nvarchar)))+cast(RM.RoadNumber as nvarchar) + ' - ' + case when RN.RoadName is null then 'unknown' else RN.RoadName end as RoadName"
+                            orderByClause = "ORDER BY RoadNumber Desc"
                     End Select
 
                     Dim selectCommandText As String
                     ' WhereSQL sits between the joins and ORDER BY. It must therefore be a
                     ' complete WHERE clause or empty, and it may use the aliases RM, RL and RN.
-                    selectCommandText = enumSort1 & " " & FROM & " " & WhereSQL & " " & enumSort2
+                    selectCommandText = selectClause & " " & FROM & " " & WhereSQL & " " & orderByClause
 
                     With selectCommand
                         .CommandText = selectCommandText
@@ -732,8 +732,8 @@ Public Class FeatureSelector
                     Dim counter As Integer = 0
                     Dim MPMemory As Decimal = Nothing
                     Dim currentPlateList As String = Nothing
-                    Dim SqlCEeCmd2 As New SqlServerCe.SqlCeCommand
-                    With SqlCEeCmd2
+                    Dim legendCommand As New SqlServerCe.SqlCeCommand
+                    With legendCommand
                         .Connection = SignRateData.SignRateSQLConnection
                         .CommandType = CommandType.Text
                     End With
@@ -743,35 +743,35 @@ Public Class FeatureSelector
                     For Each RowView As DataRowView In shallowDV
                         'bring in the SignPlates for each signpost, text fields in case there are more than one SignPlate for each SignPost
 
-                        SqlCEeCmd2.CommandText = "select legend " & _
+                        legendCommand.CommandText = "select legend " & _
                         "from SignPlates SP join SignPlateType ST " & _
                             "on sp.signplatetypeid = st.signplatetypeid " & _
                         "where (sp.dateremoved is null or sp.dateremoved > GetDate()) " & _
                             "and sp.signpostid = @SignPostID " & _
                         "order by mountposition"
-                        SqlCEeCmd2.Parameters.Clear()
-                        SqlCEeCmd2.Parameters.AddWithValue("@SignPostID", RowView("RowKey"))
+                        legendCommand.Parameters.Clear()
+                        legendCommand.Parameters.AddWithValue("@SignPostID", RowView("RowKey"))
 
                         ' The connection is opened and closed once per sign post. It must be
                         ' closed when this runs, because Open on an already open connection
                         ' throws.
-                        SqlCEeCmd2.Connection.Open()
-                        Dim SqlCeDataReader2 As SqlServerCe.SqlCeDataReader = SqlCEeCmd2.ExecuteReader
+                        legendCommand.Connection.Open()
+                        Dim legendReader As SqlServerCe.SqlCeDataReader = legendCommand.ExecuteReader
                         Dim FirstTime As Boolean = True
-                        Do While SqlCeDataReader2.Read
+                        Do While legendReader.Read
                             If FirstTime Then
                                 ' The first legend replaces the "<no plate>" text from the query.
                                 ' Posts with no current plate keep that text. "0.000" gives 0.5 as
                                 ' "0.500".
-                                RowView("Description") = Format(RowView("FeatureMP"), "0.000") + " Sign(s) - " & SqlCeDataReader2("legend").ToString
+                                RowView("Description") = Format(RowView("FeatureMP"), "0.000") + " Sign(s) - " & legendReader("legend").ToString
                                 FirstTime = False
                             Else
                                 ' Later legends are appended in mount position order, for example
                                 ' "12.345 Sign(s) - STOP/ALL WAY".
-                                RowView("Description") = RowView("Description").ToString + "/" & SqlCeDataReader2("legend").ToString
+                                RowView("Description") = RowView("Description").ToString + "/" & legendReader("legend").ToString
                             End If
                         Loop
-                        SqlCEeCmd2.Connection.Close()
+                        legendCommand.Connection.Close()
                     Next
 
                     'clear any row filter settings

@@ -210,7 +210,7 @@ Public Class GIS_EventArgs
     Private _x As Decimal
     Private _y As Decimal
     Private _z As Decimal
-    Private _s As String
+    Private _spatialID As String
 
     Public ReadOnly Property X() As Decimal
         Get
@@ -229,7 +229,7 @@ Public Class GIS_EventArgs
     End Property
     Public ReadOnly Property SpatialID() As String
         Get
-            Return _s
+            Return _spatialID
         End Get
     End Property
 
@@ -237,7 +237,7 @@ Public Class GIS_EventArgs
         _x = x
         _y = y
         _z = z
-        _s = spatialID
+        _spatialID = spatialID
     End Sub
 
 End Class

@@ -274,10 +274,10 @@ Public Class IntelliSenseTextBox
         ' Find needs the view sorted on the searched column and returns -1 when the value is
         ' absent.
         myDV.Sort = "BARSCode"
-        Dim foundATm As Integer
+        Dim foundAt As Integer
 
-        foundATm = myDV.Find(txtResult.Text)
-        If foundATm <> -1 Then
+        foundAt = myDV.Find(txtResult.Text)
+        If foundAt <> -1 Then
             _orgCode = txtResult.Text
         Else
             _orgCode = ""
@@ -302,9 +302,9 @@ Public Class IntelliSenseTextBox
         If txtResult.Text.Length > 0 Then
             Dim myDV As New DataView(intelliData)
             myDV.Sort = "BARSCode"
-            Dim foundATm As Integer
-            foundATm = myDV.Find(txtResult.Text)
-            If foundATm = -1 And txtResult.Text.Length > 0 Then
+            Dim foundAt As Integer
+            foundAt = myDV.Find(txtResult.Text)
+            If foundAt = -1 And txtResult.Text.Length > 0 Then
                 ' Reverting is no typing, so the suggestion list stays closed.
                 RemoveHandler txtResult.TextChanged, AddressOf txtResult_TextChanged
                 txtResult.Text = _orgCode
