@@ -197,7 +197,7 @@ Public Class frmDownload
                             .DisplayMember = "Description"
                             .SetItemChecked(0, True)
                         End With
-                        AddHandler lstSignType.ItemCheck, AddressOf lstRatingGroup_ItemCheck
+                        AddHandler lstSignType.ItemCheck, AddressOf lstSignType_ItemCheck
                     Else
                         Me.lstSignType.Enabled = False
                     End If
@@ -215,7 +215,7 @@ Public Class frmDownload
                             .DisplayMember = "Description"
                             .SetItemChecked(0, True)
                         End With
-                        AddHandler lstSignColor.ItemCheck, AddressOf lstFFC_ItemCheck
+                        AddHandler lstSignColor.ItemCheck, AddressOf lstSignColor_ItemCheck
                     Else
                         Me.lstSignColor.Enabled = False
                     End If
@@ -404,10 +404,10 @@ Public Class frmDownload
     ''' Keeps "All" (index 0) exclusive of the specific items. Checking "All" clears the rest. Any
     ''' other change, including unchecking "All", clears "All".
     ''' </summary>
-    Private Sub lstRatingGroup_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+    Private Sub lstSignType_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
         ' SetItemChecked raises ItemCheck again. Detaching the handler first stops it from
         ' recursing into itself.
-        RemoveHandler lstSignType.ItemCheck, AddressOf lstRatingGroup_ItemCheck
+        RemoveHandler lstSignType.ItemCheck, AddressOf lstSignType_ItemCheck
         If e.Index = 0 AndAlso e.NewValue <> System.Windows.Forms.CheckState.Unchecked Then
             For i As Int32 = 1 To lstSignType.Items.Count - 1
                 lstSignType.SetItemChecked(i, False)
@@ -415,11 +415,11 @@ Public Class frmDownload
         Else
             lstSignType.SetItemChecked(0, False)
         End If
-        AddHandler lstSignType.ItemCheck, AddressOf lstRatingGroup_ItemCheck
+        AddHandler lstSignType.ItemCheck, AddressOf lstSignType_ItemCheck
     End Sub
 
     ''' <summary>
-    ''' Same exclusivity rule as lstRatingGroup_ItemCheck, applied to the maintenance district list.
+    ''' Same exclusivity rule as lstSignType_ItemCheck, applied to the maintenance district list.
     ''' </summary>
     Private Sub lstMaintDist_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
         RemoveHandler lstMaintDist.ItemCheck, AddressOf lstMaintDist_ItemCheck
@@ -436,8 +436,8 @@ Public Class frmDownload
     ''' <summary>
     ''' Same exclusivity rule, applied to the sign color list.
     ''' </summary>
-    Private Sub lstFFC_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
-        RemoveHandler lstSignColor.ItemCheck, AddressOf lstFFC_ItemCheck
+    Private Sub lstSignColor_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+        RemoveHandler lstSignColor.ItemCheck, AddressOf lstSignColor_ItemCheck
         If e.Index = 0 AndAlso e.NewValue <> System.Windows.Forms.CheckState.Unchecked Then
             For i As Int32 = 1 To lstSignColor.Items.Count - 1
                 lstSignColor.SetItemChecked(i, False)
@@ -445,7 +445,7 @@ Public Class frmDownload
         Else
             lstSignColor.SetItemChecked(0, False)
         End If
-        AddHandler lstSignColor.ItemCheck, AddressOf lstFFC_ItemCheck
+        AddHandler lstSignColor.ItemCheck, AddressOf lstSignColor_ItemCheck
     End Sub
 
     Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click

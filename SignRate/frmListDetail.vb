@@ -65,7 +65,7 @@ Partial Public MustInherit Class frmListDetail
 #End Region
 
 #Region "Events"
-    Protected Sub frmSecurity_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Protected Sub frmListDetail_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         btnClone.Text = "&New"
         btnClone.ImageIndex = 3
     End Sub

@@ -60,7 +60,7 @@ Public Class frmMPCalc
         End If
     End Sub
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMPCalc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         setCompass()
         Me.txtMilepost.Focus()
         ' Feet is the default offset unit.

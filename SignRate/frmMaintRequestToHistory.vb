@@ -115,7 +115,7 @@ Public Class frmMaintRequestToHistory
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
-    Private Sub bntOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim isValid As Boolean = True
 
 

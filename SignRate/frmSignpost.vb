@@ -760,7 +760,7 @@ Public Class frmSignpost
     ''' <summary>
     ''' Copies one activity onto the chosen plates, and onto the post if ClonePost is set.
     ''' </summary>
-    Private Sub dgMActivy_CloneActivityRequest(ByVal dr As System.Data.DataRow) Handles dgMActivity.CloneActivityRequest
+    Private Sub dgMActivity_CloneActivityRequest(ByVal dr As System.Data.DataRow) Handles dgMActivity.CloneActivityRequest
         'determine if there are plates associated w/ this post
         Dim signPlate As Boolean = False, BindingCode As Integer
         ' A DBNull SignPlateID means the activity belongs to the post, so the post ID is passed

@@ -60,7 +60,7 @@ Partial Public Class IntelliSenseList
     ''' must run before SetLevel, which needs DataSourceView set. ValueMember equals DisplayMember,
     ''' so the selected value is the shown code.
     ''' </summary>
-    Public Sub SetInelliSenseDataSource(ByVal dataSource As DataTable, ByVal DisplayMember As String, _
+    Public Sub SetIntelliSenseDataSource(ByVal dataSource As DataTable, ByVal DisplayMember As String, _
             ByVal ToolTipMember As String)
 
         DataSourceView = New DataView(dataSource)

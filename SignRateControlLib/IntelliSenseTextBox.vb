@@ -215,7 +215,7 @@ Public Class IntelliSenseTextBox
             intelliSense = New IntelliSenseList
             intelliSense.Location = txtResult.PointToScreen(txtResult.Location)
             intelliSense.Top += txtResult.Height
-            intelliSense.SetInelliSenseDataSource(intelliData, "BARSCode", "Description")
+            intelliSense.SetIntelliSenseDataSource(intelliData, "BARSCode", "Description")
             ' Owned by the form, so it stays above it.
             intelliSense.Owner = ParentForm
             ' The control must be on a form here; the handler is removed again on close.
